@@ -85,6 +85,13 @@ Module basPublic
     Public Const UserStopCompare As Integer = 10
     Public Const ErrorStopCompare As Integer = 11
     Public Const FinishCompare As Integer = 12
+    ''' <summary>
+    ''' The log codes that frmSetTask.cmdSave_Click writes for a new and for a saved task.
+    ''' </summary>
+    Public Enum LogType
+        AddTask = basPublic.AddTask
+        SaveTask = basPublic.ModifyTask
+    End Enum
     '逻辑
     Public Const Logic_Yes As Integer = 1
     Public Const Logic_No As Integer = 0
