@@ -126,7 +126,7 @@ Module basPublic
         Dim DeleteCount As Long
         Dim UpdateCount As Long
     End Structure
-    Public TaskSyncInfo() As TaskRunInfoStructure
+    Public TaskSyncInfo() As TaskRunInfoStructure = {}
     Public TaskCompareInfo As TaskRunInfoStructure
     Public UpdatedDataInCompare As New DataTable
     Public OriginalDataInCompare As New DataTable
