@@ -10,7 +10,18 @@ End Class
 ''' a cell with Enabled False draws as a greyed button.
 ''' </summary>
 Public Class DataGridViewDisableButtonCell : Inherits DataGridViewButtonCell
-    Public Enabled As Boolean = True
+    Private EnabledValue As Boolean = True
+
+    ' A change repaints the cell, so the button shows its new state at once.
+    Public Property Enabled As Boolean
+        Get
+            Return EnabledValue
+        End Get
+        Set(ByVal value As Boolean)
+            EnabledValue = value
+            If DataGridView IsNot Nothing AndAlso RowIndex >= 0 Then DataGridView.InvalidateCell(Me)
+        End Set
+    End Property
 
     ' Each row's cell is a clone of the column's template, so Enabled is carried over here.
     Public Overrides Function Clone() As Object
