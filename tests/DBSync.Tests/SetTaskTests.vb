@@ -1,0 +1,54 @@
+Public Class SetTaskTests
+    Private Const Source As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=.\source.mdb;"
+    Private Const Target As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=.\target.mdb;"
+
+    <Fact>
+    Public Sub AddSavesTheTaskItsFieldMapAndTheLog()
+        Dim Work As New Workspace
+        Work.Run("source.mdb", "create table Src (ID INTEGER PRIMARY KEY, Name VARCHAR(20)); insert into Src values (1, 'a')")
+        Work.Run("target.mdb", "create table Dst (ID INTEGER, Name VARCHAR(20), Extra TEXT)")
+        TaskIDForSetTask = 0
+        Using Edit As New frmSetTask
+            Edit.Show()
+            Edit.txtTaskName.Text = "New"
+            Edit.txtSourceDBConnStr.Text = Source
+            Edit.txtTargetDBConnStr.Text = Target
+            Edit.TabSetTask.SelectedIndex = 1
+            Workspace.Handle(Edit, "TabSetTask_Click")
+            Edit.ComboSourceTable.SelectedIndex = 0
+            Edit.ComboTargetTable.SelectedIndex = 0
+            Assert.Equal(1, CType(Edit.DataGridSource.DataSource, DataTable).Rows.Count)
+            Assert.Equal(2, Edit.DataGridFieldMap.RowCount)
+            Assert.Equal("Integer", Edit.DataGridFieldMap.Rows(0).Cells(1).Value)
+            Assert.Equal("ID", Edit.DataGridFieldMap.Rows(0).Cells(4).Value)
+            Assert.Equal(True, Edit.DataGridFieldMap.Rows(0).Cells(8).Value)
+            Assert.Equal(20L, Edit.DataGridFieldMap.Rows(1).Cells(3).Value)
+            Workspace.Handle(Edit, "cmdSave_Click")
+        End Using
+        Assert.Equal("1 New Src Dst", Work.Run("DBSync.mdb", "select TaskID || ' ' || TaskName || ' ' || SourceTable || ' ' || TargetTable from TaskList where CreateTime is not null"))
+        Assert.Equal("ID ID 1,Name Name 0", Work.Run("DBSync.mdb", "select group_concat(SourceFieldName || ' ' || TargetFieldName || ' ' || PrimaryKey) from FieldMap where TaskID = 1"))
+        Assert.Equal(1L, Work.Run("DBSync.mdb", "select Operation from OperateLog where TaskID = 1"))
+    End Sub
+
+    <Fact>
+    Public Sub ModifyShowsTheSavedTaskAndSavesItUnderTheSameID()
+        Dim Work As New Workspace
+        Work.AddTask(2, 1, 0, 1, "", "")
+        TaskIDForSetTask = 1
+        Using Edit As New frmSetTask
+            Edit.Show()
+            Assert.Equal("T", Edit.txtTaskName.Text)
+            Assert.Equal("T", Edit.ComboTargetTable.Text)
+            Assert.Equal(3, Edit.DataGridFieldMap.RowCount)
+            Assert.Equal(True, Edit.DataGridFieldMap.Rows(0).Cells(8).Value)
+            Assert.True(Edit.RadioSyncDifference.Checked)
+            Assert.False(Edit.chkSyncDelete.Checked)
+            Edit.txtTaskName.Text = "Renamed"
+            Edit.DataGridFieldMap.Rows(2).Cells(4).Value = ""
+            Workspace.Handle(Edit, "cmdSave_Click")
+        End Using
+        Assert.Equal("Renamed", Work.Run("DBSync.mdb", "select TaskName from TaskList where TaskID = 1 and UpdateTime is not null"))
+        Assert.Equal("ID,Name", Work.Run("DBSync.mdb", "select group_concat(TargetFieldName) from FieldMap where TaskID = 1"))
+        Assert.Equal(2L, Work.Run("DBSync.mdb", "select Operation from OperateLog where TaskID = 1"))
+    End Sub
+End Class
