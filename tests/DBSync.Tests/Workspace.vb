@@ -72,13 +72,17 @@ Public Class Workspace
             Sub()
                 Dim Until As Date = Now.AddSeconds(10)
                 While Now < Until
-                    For Each Open As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                        If Open.GetType().Name = "MessageBoxForm" AndAlso Open.Visible Then
-                            Text = Open.Text
-                            Open.BeginInvoke(Sub() Open.DialogResult = Result)
-                            Exit Sub
-                        End If
-                    Next
+                    Try
+                        For Each Open As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                            If Open.GetType().Name = "MessageBoxForm" AndAlso Open.Visible Then
+                                Text = Open.Text
+                                Open.BeginInvoke(Sub() Open.DialogResult = Result)
+                                Exit Sub
+                            End If
+                        Next
+                    Catch ex As InvalidOperationException
+                        ' The list changed while it was read: look again.
+                    End Try
                     Thread.Sleep(50)
                 End While
             End Sub)
