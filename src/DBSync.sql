@@ -1,5 +1,5 @@
 -- The internal database, .\DBSync.mdb: tasks, their field maps and the operation log.
--- Times are kept as the text the program writes.
+-- Times, and the interval as typed, are kept as the text the program writes.
 CREATE TABLE TaskList (
   TaskID INTEGER PRIMARY KEY,
   TaskName VARCHAR(255),
@@ -14,7 +14,7 @@ CREATE TABLE TaskList (
   SyncDelete INTEGER,
   SyncUpdate INTEGER,
   SyncRegulation INTEGER,
-  SyncInterval DOUBLE,
+  SyncInterval TEXT,
   IntervalUnit INTEGER,
   SQLForSourceRange TEXT,
   SQLForTargetRange TEXT,
