@@ -6,7 +6,7 @@ Public Class SetTaskTests
     ''' Adds task "New" from Src to Dst through frmSetTask: tabs 1 and 2 are filled, Fill checks or
     ''' sets the rest, then 确定 saves it.
     ''' </summary>
-    Private Shared Function AddTask(ByVal Fill As Action(Of frmSetTask)) As Workspace
+    Private Shared Function SaveNewTask(ByVal Fill As Action(Of frmSetTask)) As Workspace
         Dim Work As New Workspace
         Work.Run("source.mdb", "create table Src (ID INTEGER PRIMARY KEY, Name VARCHAR(20)); insert into Src values (1, 'a')")
         Work.Run("target.mdb", "create table Dst (ID INTEGER, Name VARCHAR(20), Extra TEXT)")
@@ -28,7 +28,7 @@ Public Class SetTaskTests
 
     <Fact>
     Public Sub AddSavesTheTaskItsFieldMapAndTheLog()
-        Dim Work As Workspace = AddTask(
+        Dim Work As Workspace = SaveNewTask(
             Sub(Edit)
                 Assert.Equal(1, CType(Edit.DataGridSource.DataSource, DataTable).Rows.Count)
                 Assert.Equal(2, Edit.DataGridFieldMap.RowCount)
@@ -45,7 +45,7 @@ Public Class SetTaskTests
     <Fact>
     Public Sub ARunOnceTaskKeepsItsIntervalTextAndItsSQL()
         Const Range As String = "select * from Src where ID < 5"
-        Dim Work As Workspace = AddTask(
+        Dim Work As Workspace = SaveNewTask(
             Sub(Edit)
                 Edit.txtSyncInterval.Text = "abc"
                 Edit.txtSQLForSourceRange.Text = Range
