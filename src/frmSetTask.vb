@@ -459,7 +459,7 @@ L0:
         ErrLength = ""
         For X = 1 To DataGridFieldMap.RowCount
             ' Type and length are compared only for rows that have a target. The key flag further
-            ' down counts every ticked row, mapped or not.
+            ' down counts only ticked rows that have a target, since only those are saved.
             If DataGridFieldMap.Rows(X - 1).Cells(4).Value <> "" Then
                 FlagSelected = True
 
@@ -505,7 +505,7 @@ L0:
                     End If
                 End If
             End If
-            If DataGridFieldMap.Rows(X - 1).Cells(8).Value = True Then
+            If DataGridFieldMap.Rows(X - 1).Cells(8).Value = True AndAlso DataGridFieldMap.Rows(X - 1).Cells(4).Value <> "" Then
                 FlagKey = True
             End If
         Next X

@@ -6,10 +6,10 @@ Public Class SetTaskTests
     ''' Adds task "New" from Src to Dst through frmSetTask: tabs 1 and 2 are filled, Fill checks or
     ''' sets the rest, then 确定 saves it.
     ''' </summary>
-    Private Shared Function SaveNewTask(ByVal Fill As Action(Of frmSetTask)) As Workspace
+    Private Shared Function SaveNewTask(ByVal Fill As Action(Of frmSetTask), Optional ByVal TargetColumns As String = "ID INTEGER, Name VARCHAR(20), Extra TEXT") As Workspace
         Dim Work As New Workspace
         Work.Run("source.mdb", "create table Src (ID INTEGER PRIMARY KEY, Name VARCHAR(20)); insert into Src values (1, 'a')")
-        Work.Run("target.mdb", "create table Dst (ID INTEGER, Name VARCHAR(20), Extra TEXT)")
+        Work.Run("target.mdb", "create table Dst (" & TargetColumns & ")")
         TaskIDForSetTask = 0
         Using Edit As New frmSetTask
             Edit.Show()
@@ -57,6 +57,19 @@ Public Class SetTaskTests
             Assert.Equal("10", Edit.txtSyncInterval.Text)
             Assert.Equal(Range, Edit.txtSQLForSourceRange.Text)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnIncrementalTaskIsNotSavedWhenItsTickedKeyHasNoTarget()
+        Dim Shown As Func(Of String) = Nothing
+        Dim Work As Workspace = SaveNewTask(
+            Sub(Edit)
+                Assert.Equal(True, Edit.DataGridFieldMap.Rows(0).Cells(8).Value)
+                Edit.RadioSyncDifference.Checked = True
+                Shown = Workspace.Answer(DialogResult.OK)
+            End Sub, "Name VARCHAR(20)")
+        Assert.Equal("提示", Shown())
+        Assert.Equal(0L, Work.Run("DBSync.mdb", "select count(*) from TaskList"))
     End Sub
 
     <Fact>
