@@ -388,10 +388,10 @@ GetErr:
             KeyList = KeyList & "[" & Trim(KeyFA(i)) & "]=?"
             Dim param As IDbDataParameter = Comm.CreateParameter()
             ' The "@Key" prefix keeps a key column's parameter name distinct when the same column
-            ' also appears in Fields. Its SourceVersion is Current, so the where clause uses the
-            ' row's current key value.
+            ' also appears in Fields. Its SourceVersion is Original, so the where clause finds the
+            ' stored row even when its key value was edited.
             param.ParameterName = "@Key" & Trim(KeyFA(i))
-            param.SourceVersion = DataRowVersion.Current
+            param.SourceVersion = DataRowVersion.Original
             param.SourceColumn = Trim(KeyFA(i))
             Comm.Parameters.Add(param)
             If i < UB Then
@@ -470,6 +470,7 @@ GetErr:
         Exit Sub
 GetErr:
         LogToFile(Module_Pulict, "LogOperation", Err.Description, Err.Number)
+        If Not DBSyncCnn Is Nothing Then DBSyncCnn.Close()
     End Sub
     ''' <summary>
     ''' Builds literal insert SQL. Values pair with Fields by position. With fewer values than

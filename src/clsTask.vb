@@ -246,7 +246,6 @@ Public Class clsTask
                     End If
                 End If
                 TargetReader = GetDataReader(SqlStr, TargetConnObj)
-                SqlStr = "SELECT " & TargetFields & " FROM [" & TargetTable & "] where 1<0"
                 If TargetReader Is Nothing Then
                     TargetConnObj.Close()
                     MessageBox.Show("无法读取目标数据表" & TargetTable & "，请检查任务设置。读取数据的 SQL 语句：" & SqlStr, "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -208,6 +208,7 @@ L0:
         ' 否则新建任务，并返回新建的任务ID
         objCmd = OpenConn(DBSyncConnStr)    ' DBSyncConnStr 是 DBSync 内部数据库的连接字符串
         If objCmd Is Nothing Then
+            Exit Sub
         Else
             ' 从数据库中获取任务信息，重新保存任务或新建任务都将采用“应用修改并保存”方式。重新保存任务是将数据取出，叠加修改后应用并保存，新建任务是新增空白记录，填写各修改项，并应用保存
             strCmd = "SELECT * FROM [TaskList] Where TaskID=" & TaskID
@@ -219,8 +220,10 @@ L0:
                 ' If an existing task's row is not found, the save ends here: nothing is written
                 ' and the form stays open.
                 If TaskList Is Nothing Then
+                    objCmd.Close()
                     Exit Sub
                 ElseIf TaskList.Rows.Count <= 0 Then
+                    objCmd.Close()
                     Exit Sub
                 End If
                 TaskRow = TaskList.Rows(0)
@@ -293,13 +296,14 @@ L0:
             objCmd.Close()  ' 对象操作完成后关闭
         End If
 
-        ' This line is reached after a save, and also when the internal database cannot be opened,
-        ' in which case nothing is written. Errors jump to L0 instead and leave the form open.
+        ' This line is reached only after a save. When the internal database cannot be opened,
+        ' the save ends above and the form stays open, as errors that jump to L0 leave it.
         Me.Close()          ' 关闭窗体
 
         Exit Sub
 L0:
         LogToFile("frmSetTask", "cmdSave_Click", Err.Description, Err.Number)
+        If Not objCmd Is Nothing Then objCmd.Close()
     End Sub
 
     ' 向任务数据表中更新任务信息
@@ -557,7 +561,7 @@ L0:
                 If Not IsNumeric(txtSyncInterval.Text) Then
                     MessageBox.Show("时间间隔不是数值，请在标签4中修正。", "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Function
-                ElseIf CInt(txtSyncInterval.Text) < 1 Then
+                ElseIf CDbl(txtSyncInterval.Text) < 1 Then
                     MessageBox.Show("时间间隔不得小于1，请在标签4中修正。", "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Function
                 End If
@@ -1044,16 +1048,16 @@ L0:
                     ' has a column of the same name. Fields are matched by identical name only
                     ' when nothing is saved, as for a new task.
                     If FieldMapInDB.Rows.Count > 0 Then
-                        AlreadyInFieldMapInDB = FieldMapInDB.Select("SourceFieldName='" & dr("COLUMN_NAME") & "'")  ' select 用于从数据表中获取符合特定条件的记录
+                        AlreadyInFieldMapInDB = FieldMapInDB.Select("SourceFieldName='" & Replace(dr("COLUMN_NAME"), "'", "''") & "'")  ' select 用于从数据表中获取符合特定条件的记录
                         If AlreadyInFieldMapInDB.Length > 0 Then
                             AlreadyInFieldMap = True
-                            AlreadyInTargetFields = TargetFields.Select("COLUMN_NAME='" & AlreadyInFieldMapInDB(0)("TargetFieldName") & "'")
+                            AlreadyInTargetFields = TargetFields.Select("COLUMN_NAME='" & Replace(AlreadyInFieldMapInDB(0)("TargetFieldName"), "'", "''") & "'")
                             If AlreadyInTargetFields.Length > 0 Then
                                 AlreadyInTarget = True
                             End If
                         End If
                     Else
-                        AlreadyInTargetFields = TargetFields.Select("COLUMN_NAME='" & dr("COLUMN_NAME") & "'")
+                        AlreadyInTargetFields = TargetFields.Select("COLUMN_NAME='" & Replace(dr("COLUMN_NAME"), "'", "''") & "'")
                         If AlreadyInTargetFields.Length > 0 Then
                             AlreadyInTarget = True
                         End If
@@ -1550,7 +1554,7 @@ L0:
             If TargetFields Is Nothing Then
             ElseIf TargetFields.Rows.Count > 0 Then
                 Dim AlreadyInTargetFields() As DataRow
-                AlreadyInTargetFields = TargetFields.Select("COLUMN_NAME='" + textStr + "'")
+                AlreadyInTargetFields = TargetFields.Select("COLUMN_NAME='" + Replace(textStr, "'", "''") + "'")
                 If AlreadyInTargetFields.Length > 0 Then
                     DataGridFieldMap.Rows(Row).Cells(5).Value = CType(AlreadyInTargetFields(0)("DATA_TYPE"), OleDb.OleDbType).ToString()
                     DataGridFieldMap.Rows(Row).Cells(6).Value = AlreadyInTargetFields(0)("IS_NULLABLE")

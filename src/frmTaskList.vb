@@ -109,6 +109,7 @@ Public Class frmTaskList
 
 L0:
         LogToFile("frmTaskList", "SetDataGridForTaskList", Err.Description, Err.Number)
+        If Not cnn Is Nothing Then cnn.Close()
     End Sub
 
     Private Sub frmTaskList_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
@@ -289,6 +290,7 @@ L0:
 
 L0:
         LogToFile("frmTaskList", "cmdDelete_Click", Err.Description, Err.Number)
+        If Not cnn Is Nothing Then cnn.Close()
     End Sub
 
     Private Sub RefreshTaskList()

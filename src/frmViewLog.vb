@@ -29,6 +29,7 @@ Public Class frmViewLog
         Exit Sub
 Err_Handle:
         LogToFile("frmViewLog", "SetDataGridForOperateLog", Err.Description, Err.Number)
+        cnConnection.Close()
     End Sub
 
     Private Sub cmdDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdDelete.Click
@@ -55,6 +56,7 @@ Err_Handle:
         Exit Sub
 Err_Handle:
         LogToFile("frmViewLog", "cmdDelete_Click", Err.Description, Err.Number)
+        If Not cnConnection Is Nothing Then cnConnection.Close()
 
     End Sub
 End Class
