@@ -16,7 +16,7 @@ Module basPublic
     Public Const CompareScalar_Max As Integer = 100000
     '模块名称
     Public Const Module_TaskList As String = "frmTaskList"
-    Public Const Module_Pulict As String = "basPublic"
+    Public Const Module_Public As String = "basPublic"
     Public Const Module_ViewLog As String = "frmViewLog"
     Public Const Module_SetTask As String = "frmSetTask"
     Public Const Module_Task As String = "clsTask"
@@ -156,14 +156,12 @@ Module basPublic
 
         Exit Function
 GetErr:
-        LogToFile(Module_Pulict, "OpenConn", Err.Description, Err.Number)
+        LogToFile(Module_Public, "OpenConn", Err.Description, Err.Number)
     End Function
     Public Function GetDataTable(ByVal strSQL As String, ByVal Conn As OleDbConnection) As DataTable
         Dim Comm As New OleDbCommand
         Dim da As New OleDbDataAdapter
         Dim ds As New DataSet
-        Dim dt As New DataTable
-        Dim i As Integer
 
         On Error GoTo GetErr
         GetDataTable = Nothing
@@ -179,7 +177,7 @@ GetErr:
         da.Fill(ds)
         Return ds.Tables(0)
 GetErr:
-        LogToFile(Module_Pulict, "GetDataTable", Err.Description, Err.Number)
+        LogToFile(Module_Public, "GetDataTable", Err.Description, Err.Number)
     End Function
     Public Function GetDataReader(ByVal strSQL As String, ByVal Conn As OleDbConnection) As OleDbDataReader
         Dim Comm As New OleDbCommand
@@ -195,7 +193,7 @@ GetErr:
         GetDataReader = Comm.ExecuteReader
         Exit Function
 GetErr:
-        LogToFile(Module_Pulict, "GetDataReader", Err.Description, Err.Number)
+        LogToFile(Module_Public, "GetDataReader", Err.Description, Err.Number)
     End Function
     Public Function GetDataScalar(ByVal strSQL As String, ByVal Conn As OleDbConnection) As Long
         Dim Comm As New OleDbCommand
@@ -212,7 +210,7 @@ GetErr:
         GetDataScalar = Comm.ExecuteScalar
         Exit Function
 GetErr:
-        LogToFile(Module_Pulict, "GetDataSacalar", Err.Description, Err.Number)
+        LogToFile(Module_Public, "GetDataScalar", Err.Description, Err.Number)
     End Function
     Public Function GetPrimaryKey(ByVal strTable As String, ByVal Conn As OleDbConnection) As String
         Dim Comm As New OleDbCommand
@@ -241,7 +239,7 @@ GetErr:
         Next
         Exit Function
 GetErr:
-        LogToFile(Module_Pulict, "GetPrimaryKey", Err.Description, Err.Number)
+        LogToFile(Module_Public, "GetPrimaryKey", Err.Description, Err.Number)
     End Function
     Private Sub GetSchemaInfo(ByVal connection As OleDbConnection)
         On Error GoTo GetErr
@@ -257,7 +255,7 @@ GetErr:
         Next
         Exit Sub
 GetErr:
-        LogToFile(Module_Pulict, "GetSchemaInfo", Err.Description, Err.Number)
+        LogToFile(Module_Public, "GetSchemaInfo", Err.Description, Err.Number)
     End Sub
 
     ''' <summary>
@@ -346,7 +344,7 @@ GetErr:
         CreateInsertCommand = Comm
         Exit Function
 GetErr:
-        LogToFile(Module_Pulict, "CreateInsertCommand", Err.Description, Err.Number)
+        LogToFile(Module_Public, "CreateInsertCommand", Err.Description, Err.Number)
     End Function
     ''' <summary>
     ''' Builds a parameterised update. The set parameters are added first and the key parameters
@@ -407,7 +405,7 @@ GetErr:
         CreateUpdateCommand = Comm
         Exit Function
 GetErr:
-        LogToFile(Module_Pulict, "CreateUpdateCommand", Err.Description, Err.Number)
+        LogToFile(Module_Public, "CreateUpdateCommand", Err.Description, Err.Number)
     End Function
     ''' <summary>
     ''' Builds a parameterised delete. Several key columns are joined with " and ", and the
@@ -447,7 +445,7 @@ GetErr:
         CreateDeleteCommand = Comm
         Exit Function
 GetErr:
-        LogToFile(Module_Pulict, "CreateDeleteCommand", Err.Description, Err.Number)
+        LogToFile(Module_Public, "CreateDeleteCommand", Err.Description, Err.Number)
     End Function
     ''' <summary>
     ''' Opens and closes its own connection for each entry, and stamps the entry with the current
@@ -469,7 +467,7 @@ GetErr:
         DBSyncCnn.Close()
         Exit Sub
 GetErr:
-        LogToFile(Module_Pulict, "LogOperation", Err.Description, Err.Number)
+        LogToFile(Module_Public, "LogOperation", Err.Description, Err.Number)
         If Not DBSyncCnn Is Nothing Then DBSyncCnn.Close()
     End Sub
     ''' <summary>
@@ -510,7 +508,7 @@ GetErr:
         CreateInsertSQL = strSQL
         Exit Function
 GetErr:
-        LogToFile(Module_Pulict, "CreateInsertSQL", Err.Description, Err.Number)
+        LogToFile(Module_Public, "CreateInsertSQL", Err.Description, Err.Number)
     End Function
     Public Function ChkType(ByVal val As Object) As Object
         Const Module_Name As String = "ChkType"
@@ -529,7 +527,7 @@ GetErr:
         End If
         Exit Function
 GetErr:
-        LogToFile(Module_Pulict, "ChkType", Err.Description, Err.Number)
+        LogToFile(Module_Public, "ChkType", Err.Description, Err.Number)
     End Function
     Public Function DBQuoted(ByVal varTemp As Object) As String
         Const Module_Name As String = "DBQuoted"
@@ -544,7 +542,7 @@ GetErr:
         End If
         Exit Function
 GetErr:
-        LogToFile(Module_Pulict, "DBQuoted", Err.Description, Err.Number)
+        LogToFile(Module_Public, "DBQuoted", Err.Description, Err.Number)
     End Function
 
     ''' <summary>
@@ -632,7 +630,7 @@ GetErr:
 
         Exit Function
 GetErr:
-        LogToFile(Module_Pulict, "GetTaskIndex", Err.Description, Err.Number)
+        LogToFile(Module_Public, "GetTaskIndex", Err.Description, Err.Number)
     End Function
     Private Sub TryEVAL()
         Dim expr As String = "3 + 4"
@@ -648,27 +646,27 @@ GetErr:
         MsgBox("method 1: " & CStr(Result))
 
         'codedom
-        Dim provider19 As CodeDomProvider = New VBCodeProvider
-        Dim parameters2 As CompilerParameters = New CompilerParameters
-        Dim results3 As CompilerResults = Nothing
-        Dim instance5 As Object = Nothing
-        Dim result6 As Object = Nothing
+        Dim provider As CodeDomProvider = New VBCodeProvider
+        Dim parameters As CompilerParameters = New CompilerParameters
+        Dim results As CompilerResults = Nothing
+        Dim compiledInstance As Object = Nothing
+        Dim compiledResult As Object = Nothing
 
-        Dim source2 As String = "Public Class MainClass " & vbCrLf & _
+        Dim source As String = "Public Class MainClass " & vbCrLf & _
                                 "   Public Shared Function Eval() As Integer" & vbCrLf & _
                                 "      Return 4 + 4" & vbCrLf & _
                                 "   End Function" & vbCrLf & _
                                 "End Class"
-        parameters2.CompilerOptions = "/t:library"
-        parameters2.GenerateInMemory = True
-        results3 = provider19.CompileAssemblyFromSource(parameters2, source2)
+        parameters.CompilerOptions = "/t:library"
+        parameters.GenerateInMemory = True
+        results = provider.CompileAssemblyFromSource(parameters, source)
 
-        If (results3.Errors.Count <> 0) Then
+        If (results.Errors.Count <> 0) Then
             MsgBox("Error")
         End If
-        instance5 = results3.CompiledAssembly.CreateInstance("MainClass")
-        result6 = instance5.GetType.GetMethod("Eval").Invoke(instance5, Nothing)
-        MsgBox("method 2: " & CStr(result6))
+        compiledInstance = results.CompiledAssembly.CreateInstance("MainClass")
+        compiledResult = compiledInstance.GetType.GetMethod("Eval").Invoke(compiledInstance, Nothing)
+        MsgBox("method 2: " & CStr(compiledResult))
 
         'DataTable
         Dim t As New DataTable
