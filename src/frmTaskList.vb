@@ -3,7 +3,7 @@ Public Class frmTaskList
     Private TaskListInfo As DataTable
 
     Private Sub frmTaskList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Text = "DBSync V1.0"
+        Me.Text = "DBSync " & DBSyncVersion
 
         ' A relative Data Source resolves against the current working directory, while LogDir
         ' below uses the executable's folder.
@@ -21,9 +21,9 @@ Public Class frmTaskList
 
         Dim I, RowIndex, StatusCode As Integer
         Dim SQLStr As String
-        Dim clsxx As DataGridViewDisableButtonCell
-        Dim clsxx2 As DataGridViewDisableButtonCell
-        Dim clsxx3 As DataGridViewDisableButtonCell, cls4 As DataGridViewDisableButtonCell
+        Dim CompareCell As DataGridViewDisableButtonCell
+        Dim StartSyncCell As DataGridViewDisableButtonCell
+        Dim StopSyncCell As DataGridViewDisableButtonCell, ModifyTaskCell As DataGridViewDisableButtonCell
         Dim cnn As OleDbConnection
 
         ' Rows are added by hand, so any bound source and old rows are cleared before refilling.
@@ -38,21 +38,21 @@ Public Class frmTaskList
 
         If Not TaskListInfo Is Nothing AndAlso TaskListInfo.Rows.Count > 0 Then
 
-            Dim dataRow2 As DataRow
-            For Each dataRow2 In Me.TaskListInfo.Rows
+            Dim TaskRow As DataRow
+            For Each TaskRow In Me.TaskListInfo.Rows
 
                 RowIndex = DataGridTaskList.Rows.Add()
 
                 DataGridTaskList.Rows(RowIndex).Cells(0).Value = False
 
-                DataGridTaskList.Rows(RowIndex).Cells(1).Value = dataRow2("TaskID")
-                DataGridTaskList.Rows(RowIndex).Cells(2).Value = dataRow2("TaskName")
+                DataGridTaskList.Rows(RowIndex).Cells(1).Value = TaskRow("TaskID")
+                DataGridTaskList.Rows(RowIndex).Cells(2).Value = TaskRow("TaskName")
 
                 DataGridTaskList.Rows(RowIndex).Cells(3).Value = ""
                 DataGridTaskList.Rows(RowIndex).Cells(4).Value = ""
                 DataGridTaskList.Rows(RowIndex).Cells(5).Value = ""
 
-                I = GetTaskIndex(dataRow2("TaskID"))
+                I = GetTaskIndex(TaskRow("TaskID"))
 
                 StatusCode = TaskSyncInfo(I).Status
 
@@ -76,23 +76,23 @@ Public Class frmTaskList
                     DataGridTaskList.Rows(RowIndex).Cells(9).Value = TaskSyncInfo(I).NextStartTime
                 End If
 
-                clsxx = CType(DataGridTaskList.Rows(RowIndex).Cells(3), DataGridViewDisableButtonCell)
-                clsxx2 = CType(DataGridTaskList.Rows(RowIndex).Cells(4), DataGridViewDisableButtonCell)
-                clsxx3 = CType(DataGridTaskList.Rows(RowIndex).Cells(5), DataGridViewDisableButtonCell)
-                cls4 = CType(DataGridTaskList.Rows(RowIndex).Cells(11), DataGridViewDisableButtonCell)
+                CompareCell = CType(DataGridTaskList.Rows(RowIndex).Cells(3), DataGridViewDisableButtonCell)
+                StartSyncCell = CType(DataGridTaskList.Rows(RowIndex).Cells(4), DataGridViewDisableButtonCell)
+                StopSyncCell = CType(DataGridTaskList.Rows(RowIndex).Cells(5), DataGridViewDisableButtonCell)
+                ModifyTaskCell = CType(DataGridTaskList.Rows(RowIndex).Cells(11), DataGridViewDisableButtonCell)
 
                 ' Status 2 or 3 counts as running: Compare, Start and Modify are disabled and only
                 ' Stop is enabled. RestoreTask and CellClick use the same pattern.
-                If StatusCode = 2 Or StatusCode = 3 Then
-                    clsxx.Enabled = False
-                    clsxx2.Enabled = False
-                    clsxx3.Enabled = True
-                    cls4.Enabled = False
+                If StatusCode = TaskStatus_Reading Or StatusCode = TaskStatus_Doing Then
+                    CompareCell.Enabled = False
+                    StartSyncCell.Enabled = False
+                    StopSyncCell.Enabled = True
+                    ModifyTaskCell.Enabled = False
                 Else
-                    clsxx.Enabled = True
-                    clsxx2.Enabled = True
-                    clsxx3.Enabled = False
-                    cls4.Enabled = True
+                    CompareCell.Enabled = True
+                    StartSyncCell.Enabled = True
+                    StopSyncCell.Enabled = False
+                    ModifyTaskCell.Enabled = True
                 End If
 
             Next
@@ -154,9 +154,9 @@ L0:
     End Sub
 
     Private Sub DataGridTaskList_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridTaskList.CellClick
-        Dim clsxx As DataGridViewDisableButtonCell
-        Dim clsxx4 As DataGridViewDisableButtonCell
-        Dim clsxx5 As DataGridViewDisableButtonCell
+        Dim CompareCell As DataGridViewDisableButtonCell
+        Dim StartSyncCell As DataGridViewDisableButtonCell
+        Dim StopSyncCell As DataGridViewDisableButtonCell
         Dim TaskID As Long
         Dim I, RowIndex, ColumnIndex As Integer
 
@@ -169,30 +169,30 @@ L0:
         ' Column 1 holds the TaskID that every button in the row acts on.
         TaskID = DataGridTaskList.Rows(RowIndex).Cells(1).Value
         If ColumnIndex = 3 Then '  列3
-            clsxx = CType(DataGridTaskList.Rows(RowIndex).Cells(3), DataGridViewDisableButtonCell)
+            CompareCell = CType(DataGridTaskList.Rows(RowIndex).Cells(3), DataGridViewDisableButtonCell)
 
-            If clsxx.Enabled = True Then
+            If CompareCell.Enabled = True Then
                 TaskIDForCompare = TaskID
                 frmCompare.ShowDialog()
             End If
         ElseIf ColumnIndex = 4 Then '   列4
-            clsxx4 = CType(DataGridTaskList.Rows(RowIndex).Cells(4), DataGridViewDisableButtonCell)
+            StartSyncCell = CType(DataGridTaskList.Rows(RowIndex).Cells(4), DataGridViewDisableButtonCell)
 
-            If clsxx4.Enabled = True Then
+            If StartSyncCell.Enabled = True Then
                 Dim RunSync As New clsTask
                 RunSync.TaskID = TaskID
                 If RunSync.CheckTask(False) Then
 
-                    clsxx = CType(DataGridTaskList.Rows(RowIndex).Cells(3), DataGridViewDisableButtonCell)
-                    clsxx5 = CType(DataGridTaskList.Rows(RowIndex).Cells(5), DataGridViewDisableButtonCell)
-                    Dim clsxx6 As DataGridViewDisableButtonCell
+                    CompareCell = CType(DataGridTaskList.Rows(RowIndex).Cells(3), DataGridViewDisableButtonCell)
+                    StopSyncCell = CType(DataGridTaskList.Rows(RowIndex).Cells(5), DataGridViewDisableButtonCell)
+                    Dim ModifyTaskCell As DataGridViewDisableButtonCell
 
-                    clsxx6 = CType(DataGridTaskList.Rows(RowIndex).Cells(11), DataGridViewDisableButtonCell)
+                    ModifyTaskCell = CType(DataGridTaskList.Rows(RowIndex).Cells(11), DataGridViewDisableButtonCell)
 
-                    clsxx.Enabled = False
-                    clsxx4.Enabled = False
-                    clsxx5.Enabled = True
-                    clsxx6.Enabled = False
+                    CompareCell.Enabled = False
+                    StartSyncCell.Enabled = False
+                    StopSyncCell.Enabled = True
+                    ModifyTaskCell.Enabled = False
 
                     Dim TaskSyncProcess As New Threading.Thread(AddressOf RunSync.Sync)
                     ' The handler is attached before Start so that a fast task's end event still
@@ -205,9 +205,9 @@ L0:
                 End If
             End If
         ElseIf ColumnIndex = 5 Then
-            clsxx5 = CType(DataGridTaskList.Rows(RowIndex).Cells(5), DataGridViewDisableButtonCell)
-            If clsxx5.Enabled = True Then
-                clsxx5.Enabled = False
+            StopSyncCell = CType(DataGridTaskList.Rows(RowIndex).Cells(5), DataGridViewDisableButtonCell)
+            If StopSyncCell.Enabled = True Then
+                StopSyncCell.Enabled = False
                 I = GetTaskIndex(TaskID)
                 ' This only sets the flag and disables Stop so repeated clicks do nothing. The
                 ' other buttons come back in RestoreTask when the task raises TaskEndEvent.
@@ -217,9 +217,9 @@ L0:
             TaskIDForOperateLog = TaskID
             frmViewLog.ShowDialog()
         ElseIf ColumnIndex = 11 Then
-            Dim clsxx6 As DataGridViewDisableButtonCell
-            clsxx6 = CType(DataGridTaskList.Rows(RowIndex).Cells(11), DataGridViewDisableButtonCell)
-            If clsxx6.Enabled = True Then
+            Dim ModifyTaskCell As DataGridViewDisableButtonCell
+            ModifyTaskCell = CType(DataGridTaskList.Rows(RowIndex).Cells(11), DataGridViewDisableButtonCell)
+            If ModifyTaskCell.Enabled = True Then
                 TaskIDForSetTask = TaskID
                 frmSetTask.ShowDialog()
 
@@ -299,9 +299,9 @@ L0:
             Dim I, J As Integer
             Dim TaskID As Long
 
-            Dim clsxx As DataGridViewDisableButtonCell
-            Dim clsxx4 As DataGridViewDisableButtonCell
-            Dim clsxx5 As DataGridViewDisableButtonCell
+            Dim CompareCell As DataGridViewDisableButtonCell
+            Dim StartSyncCell As DataGridViewDisableButtonCell
+            Dim StopSyncCell As DataGridViewDisableButtonCell
 
             For I = 0 To TaskSyncInfo.Length - 1
                 TaskID = TaskSyncInfo(I).TaskID
@@ -309,12 +309,12 @@ L0:
                 For J = 0 To DataGridTaskList.Rows.Count - 1
                     If DataGridTaskList.Rows(J).Cells(1).Value = TaskID Then 'Found TaskID
 
-                        If TaskSyncInfo(I).Status = 3 Then
+                        If TaskSyncInfo(I).Status = TaskStatus_Doing Then
                             ' Plus binds tighter than ampersand, so each pair is summed before
                             ' joining. With source 40 and target 60 passed of 100 and 100 rows,
                             ' this shows 扫描100/200.
                             DataGridTaskList.Rows(J).Cells(6).Value = _
-                                SyncStatusDesc(3) & ",扫描" & TaskSyncInfo(I).SourcePassedCount + TaskSyncInfo(I).TargetPassedCount & _
+                                SyncStatusDesc(TaskStatus_Doing) & ",扫描" & TaskSyncInfo(I).SourcePassedCount + TaskSyncInfo(I).TargetPassedCount & _
                                 "/" & TaskSyncInfo(I).SourceRowCount + TaskSyncInfo(I).TargetRowCount & ",增" & _
                                 TaskSyncInfo(I).InsertCount & ",删" & TaskSyncInfo(I).DeleteCount & _
                                 ",改" & TaskSyncInfo(I).UpdateCount
@@ -337,21 +337,21 @@ L0:
                         Else
                             DataGridTaskList.Rows(J).Cells(9).Value = TaskSyncInfo(I).NextStartTime
 
-                            clsxx4 = CType(DataGridTaskList.Rows(J).Cells(4), DataGridViewDisableButtonCell)
+                            StartSyncCell = CType(DataGridTaskList.Rows(J).Cells(4), DataGridViewDisableButtonCell)
                             ' Scheduled start: fires only while the start button is enabled, so
                             ' disabling it below before the thread starts keeps the next
                             ' one-second tick from launching the same task again.
-                            If clsxx4.Enabled = True And Now > TaskSyncInfo(I).NextStartTime Then
-                                clsxx = CType(DataGridTaskList.Rows(J).Cells(3), DataGridViewDisableButtonCell)
-                                clsxx5 = CType(DataGridTaskList.Rows(J).Cells(5), DataGridViewDisableButtonCell)
+                            If StartSyncCell.Enabled = True And Now > TaskSyncInfo(I).NextStartTime Then
+                                CompareCell = CType(DataGridTaskList.Rows(J).Cells(3), DataGridViewDisableButtonCell)
+                                StopSyncCell = CType(DataGridTaskList.Rows(J).Cells(5), DataGridViewDisableButtonCell)
 
-                                Dim clsxx6 As DataGridViewDisableButtonCell
-                                clsxx6 = CType(DataGridTaskList.Rows(J).Cells(11), DataGridViewDisableButtonCell)
+                                Dim ModifyTaskCell As DataGridViewDisableButtonCell
+                                ModifyTaskCell = CType(DataGridTaskList.Rows(J).Cells(11), DataGridViewDisableButtonCell)
 
-                                clsxx.Enabled = False
-                                clsxx4.Enabled = False
-                                clsxx5.Enabled = True
-                                clsxx6.Enabled = False
+                                CompareCell.Enabled = False
+                                StartSyncCell.Enabled = False
+                                StopSyncCell.Enabled = True
+                                ModifyTaskCell.Enabled = False
 
                                 TaskSyncInfo(I).UserStop = 0
                                 ' Scheduled runs add to RepeatCount, while a manual start from
@@ -376,33 +376,33 @@ L0:
         End Try
     End Sub
 
-    Private Function TaskFinish(ByVal TaskID As Long)
+    Private Sub TaskFinish(ByVal TaskID As Long)
         Dim d As New TaskEndCallBack(AddressOf RestoreTask)
         ' TaskEndEvent is raised on the worker thread, so RestoreTask is marshalled to the UI
         ' thread. Invoke blocks the worker until it returns.
         Me.Invoke(d, New Object() {TaskID})
-    End Function
+    End Sub
     Public Delegate Sub TaskEndCallBack(ByVal TaskID As Long)
     Private Sub RestoreTask(ByVal TaskID As Long)
         On Error GoTo L0
 
-        Dim clsxx As DataGridViewDisableButtonCell
-        Dim clsxx2 As DataGridViewDisableButtonCell
-        Dim clsxx3 As DataGridViewDisableButtonCell, cls4 As DataGridViewDisableButtonCell
+        Dim CompareCell As DataGridViewDisableButtonCell
+        Dim StartSyncCell As DataGridViewDisableButtonCell
+        Dim StopSyncCell As DataGridViewDisableButtonCell, ModifyTaskCell As DataGridViewDisableButtonCell
         Dim I As Integer
 
         ' Only the first row with a matching TaskID is updated. If the row was deleted meanwhile,
         ' nothing changes.
         For I = 0 To DataGridTaskList.Rows.Count - 1
             If DataGridTaskList.Rows(I).Cells(1).Value = TaskID Then
-                clsxx = CType(DataGridTaskList.Rows(I).Cells(3), DataGridViewDisableButtonCell)
-                clsxx2 = CType(DataGridTaskList.Rows(I).Cells(4), DataGridViewDisableButtonCell)
-                clsxx3 = CType(DataGridTaskList.Rows(I).Cells(5), DataGridViewDisableButtonCell)
-                cls4 = CType(DataGridTaskList.Rows(I).Cells(11), DataGridViewDisableButtonCell)
-                clsxx.Enabled = True
-                clsxx2.Enabled = True
-                clsxx3.Enabled = False
-                cls4.Enabled = True
+                CompareCell = CType(DataGridTaskList.Rows(I).Cells(3), DataGridViewDisableButtonCell)
+                StartSyncCell = CType(DataGridTaskList.Rows(I).Cells(4), DataGridViewDisableButtonCell)
+                StopSyncCell = CType(DataGridTaskList.Rows(I).Cells(5), DataGridViewDisableButtonCell)
+                ModifyTaskCell = CType(DataGridTaskList.Rows(I).Cells(11), DataGridViewDisableButtonCell)
+                CompareCell.Enabled = True
+                StartSyncCell.Enabled = True
+                StopSyncCell.Enabled = False
+                ModifyTaskCell.Enabled = True
                 Exit For
             End If
 
@@ -429,7 +429,7 @@ L0:
 
 L0:     'Check if all thread stopped
         For I = 0 To LenTaskSyncInfo - 1
-            If TaskSyncInfo(I).Status = 2 Or TaskSyncInfo(I).Status = 3 Then
+            If TaskSyncInfo(I).Status = TaskStatus_Reading Or TaskSyncInfo(I).Status = TaskStatus_Doing Then
                 Threading.Thread.Sleep(500)
                 GoTo L0
             End If
@@ -445,13 +445,13 @@ L1:
 
         I = GetTaskIndex(TaskID)
         ' A task that is not running needs no signal, and deletion continues at once.
-        If TaskSyncInfo(I).Status <> 2 And TaskSyncInfo(I).Status <> 3 Then Exit Sub
+        If TaskSyncInfo(I).Status <> TaskStatus_Reading And TaskSyncInfo(I).Status <> TaskStatus_Doing Then Exit Sub
         TaskSyncInfo(I).UserStop = 2
 
 L1:     'Check if the thread stopped
         ' Polls every 100 ms. It has no timeout, so it waits as long as the task stays in status 2
         ' or 3.
-        If TaskSyncInfo(I).Status = 2 Or TaskSyncInfo(I).Status = 3 Then
+        If TaskSyncInfo(I).Status = TaskStatus_Reading Or TaskSyncInfo(I).Status = TaskStatus_Doing Then
             Threading.Thread.Sleep(100)
             GoTo L1
         End If
