@@ -26,27 +26,27 @@ Partial Class frmCompare
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmCompare))
-        Me.lblTaskList = New System.Windows.Forms.Label
+        Me.lblStatusCaption = New System.Windows.Forms.Label
         Me.cmdStop = New System.Windows.Forms.Button
         Me.DataGridScanResult = New System.Windows.Forms.DataGridView
         Me.cmdStart = New System.Windows.Forms.Button
-        Me.Label1 = New System.Windows.Forms.Label
+        Me.lblScanResult = New System.Windows.Forms.Label
         Me.timerScanTaskRunInfo = New System.Windows.Forms.Timer(Me.components)
         Me.lblStatus = New System.Windows.Forms.Label
         CType(Me.DataGridScanResult, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'lblTaskList
+        'lblStatusCaption
         '
-        Me.lblTaskList.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.lblStatusCaption.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.lblTaskList.AutoSize = True
-        Me.lblTaskList.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.lblTaskList.Location = New System.Drawing.Point(12, 30)
-        Me.lblTaskList.Name = "lblTaskList"
-        Me.lblTaskList.Size = New System.Drawing.Size(65, 12)
-        Me.lblTaskList.TabIndex = 21
-        Me.lblTaskList.Text = "执行状态："
+        Me.lblStatusCaption.AutoSize = True
+        Me.lblStatusCaption.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblStatusCaption.Location = New System.Drawing.Point(12, 30)
+        Me.lblStatusCaption.Name = "lblStatusCaption"
+        Me.lblStatusCaption.Size = New System.Drawing.Size(65, 12)
+        Me.lblStatusCaption.TabIndex = 21
+        Me.lblStatusCaption.Text = "执行状态："
         '
         'cmdStop
         '
@@ -97,17 +97,17 @@ Partial Class frmCompare
         Me.cmdStart.Text = "开始"
         Me.cmdStart.UseVisualStyleBackColor = True
         '
-        'Label1
+        'lblScanResult
         '
-        Me.Label1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.lblScanResult.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label1.AutoSize = True
-        Me.Label1.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.Label1.Location = New System.Drawing.Point(360, 9)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(113, 12)
-        Me.Label1.TabIndex = 23
-        Me.Label1.Text = "扫描并预览增量数据"
+        Me.lblScanResult.AutoSize = True
+        Me.lblScanResult.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblScanResult.Location = New System.Drawing.Point(360, 9)
+        Me.lblScanResult.Name = "lblScanResult"
+        Me.lblScanResult.Size = New System.Drawing.Size(113, 12)
+        Me.lblScanResult.TabIndex = 23
+        Me.lblScanResult.Text = "扫描并预览增量数据"
         '
         'timerScanTaskRunInfo
         '
@@ -131,9 +131,9 @@ Partial Class frmCompare
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(837, 660)
         Me.Controls.Add(Me.lblStatus)
-        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.lblScanResult)
         Me.Controls.Add(Me.cmdStart)
-        Me.Controls.Add(Me.lblTaskList)
+        Me.Controls.Add(Me.lblStatusCaption)
         Me.Controls.Add(Me.cmdStop)
         Me.Controls.Add(Me.DataGridScanResult)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
@@ -146,11 +146,11 @@ Partial Class frmCompare
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents lblTaskList As System.Windows.Forms.Label
+    Friend WithEvents lblStatusCaption As System.Windows.Forms.Label
     Friend WithEvents cmdStop As System.Windows.Forms.Button
     Friend WithEvents DataGridScanResult As System.Windows.Forms.DataGridView
     Friend WithEvents cmdStart As System.Windows.Forms.Button
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblScanResult As System.Windows.Forms.Label
     Friend WithEvents timerScanTaskRunInfo As System.Windows.Forms.Timer
     Friend WithEvents lblStatus As System.Windows.Forms.Label
 End Class

@@ -35,11 +35,11 @@ Public Class frmCompare
     End Sub
 
     Public Delegate Sub TaskEndCallBack() 'taskEndCallback
-    Private Function TaskFinish()
+    Private Sub TaskFinish()
         ' Invoke runs RestoreTask on the form's UI thread and waits for it, whatever thread raises
         ' the event.
         Me.Invoke(New TaskEndCallBack(AddressOf RestoreTask))
-    End Function
+    End Sub
 
     Private Sub RestoreTask()
         cmdStart.Enabled = True
@@ -55,7 +55,7 @@ Public Class frmCompare
     End Sub
 
     Private Sub timerScanTaskRunInfo_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timerScanTaskRunInfo.Tick
-        If TaskCompareInfo.Status = 3 Then
+        If TaskCompareInfo.Status = TaskStatus_Doing Then
             ' For example, 100+50 rows passed out of 200+200 shows "扫描150/400".
             lblStatus.Text = "扫描" & (TaskCompareInfo.SourcePassedCount + TaskCompareInfo.TargetPassedCount) & "/" & (TaskCompareInfo.SourceRowCount + TaskCompareInfo.TargetRowCount) & ",找到增量：" & _
             "增" & TaskCompareInfo.InsertCount & ",删" & TaskCompareInfo.DeleteCount & ",改" & TaskCompareInfo.UpdateCount
@@ -71,11 +71,11 @@ Public Class frmCompare
     Private Sub StopThread()
         On Error GoTo ErrHandler
 
-        If TaskCompareInfo.Status <> 2 And TaskCompareInfo.Status <> 3 Then Exit Sub
+        If TaskCompareInfo.Status <> TaskStatus_Reading And TaskCompareInfo.Status <> TaskStatus_Doing Then Exit Sub
 
         TaskCompareInfo.UserStop = 2
         ' This blocks the UI thread, polling every 100 ms until the worker leaves status 2 or 3.
-        Do While TaskCompareInfo.Status = 2 Or TaskCompareInfo.Status = 3 'status=2 think it is stop
+        Do While TaskCompareInfo.Status = TaskStatus_Reading Or TaskCompareInfo.Status = TaskStatus_Doing 'status=2 think it is stop
             System.Threading.Thread.Sleep(100)
         Loop
         System.Threading.Thread.Sleep(100)
@@ -98,11 +98,11 @@ ErrHandler:
         ' 853x698 is the designed window size, with a 813x597 grid. For example, a width of 953
         ' gives a grid width of 913.
         Dim newWidth As Integer = Me.Width - 853 + 813 'width:853
-        Dim newHeigh As Integer = Me.Height - 698 + 597 'height:698
+        Dim newHeight As Integer = Me.Height - 698 + 597 'height:698
         DataGridScanResult.Width = newWidth
-        DataGridScanResult.Height = newHeigh
-        ' Keeps Label1 centred. A width of 953 gives Left = 50 + 360 = 410.
-        Label1.Left = (Me.Width - 853) / 2 + 360
+        DataGridScanResult.Height = newHeight
+        ' Keeps lblScanResult centred. A width of 953 gives Left = 50 + 360 = 410.
+        lblScanResult.Left = (Me.Width - 853) / 2 + 360
     End Sub
 
     Private Sub frmCompare_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
@@ -117,37 +117,37 @@ ErrHandler:
     Private Sub SetModifiedPrompt()
         Dim i As Integer
         Dim v As Long
-        Dim RowId1 As Long 'rowid从1开始
-        Dim RowId2 As Long 'rowid从1开始
-        Dim MyColor As Color = Color.FromArgb(255, 0, 0)
+        Dim OriginalRowIndex As Long 'rowid从1开始
+        Dim UpdatedRowIndex As Long 'rowid从1开始
+        Dim ModifiedColor As Color = Color.FromArgb(255, 0, 0)
 
         For v = 0 To DataGridScanResult.Rows.Count - 1
             ' Cell 0 holds a 1-based row in OriginalDataInCompare. A value of 0 gives -1, and the
             ' row is skipped.
-            RowId1 = DataGridScanResult.Rows(v).Cells(0).Value - 1
-            RowId2 = DataGridScanResult.Rows(v).Cells(1).Value - 1
-            If RowId1 >= 0 Then
+            OriginalRowIndex = DataGridScanResult.Rows(v).Cells(0).Value - 1
+            UpdatedRowIndex = DataGridScanResult.Rows(v).Cells(1).Value - 1
+            If OriginalRowIndex >= 0 Then
                 ' Grid column i matches Original column i - 3, so the first three columns are not
                 ' compared.
                 For i = 3 To DataGridScanResult.ColumnCount - 1
-                    If Not (IsDBNull(UpdatedDataInCompare.Rows(RowId2).Item(i)) And IsDBNull(OriginalDataInCompare.Rows(RowId1).Item(i - 3))) Then
-                        If IsDBNull(UpdatedDataInCompare.Rows(RowId2).Item(i)) Then
-                            DataGridScanResult.Rows(v).Cells(i).ToolTipText = "原值：" & OriginalDataInCompare.Rows(RowId1).Item(i - 3)
-                        ElseIf IsDBNull(OriginalDataInCompare.Rows(RowId1).Item(i - 3)) Then
-                            DataGridScanResult.Rows(v).Cells(i).Style.ForeColor = MyColor
+                    If Not (IsDBNull(UpdatedDataInCompare.Rows(UpdatedRowIndex).Item(i)) And IsDBNull(OriginalDataInCompare.Rows(OriginalRowIndex).Item(i - 3))) Then
+                        If IsDBNull(UpdatedDataInCompare.Rows(UpdatedRowIndex).Item(i)) Then
+                            DataGridScanResult.Rows(v).Cells(i).ToolTipText = "原值：" & OriginalDataInCompare.Rows(OriginalRowIndex).Item(i - 3)
+                        ElseIf IsDBNull(OriginalDataInCompare.Rows(OriginalRowIndex).Item(i - 3)) Then
+                            DataGridScanResult.Rows(v).Cells(i).Style.ForeColor = ModifiedColor
                             DataGridScanResult.Rows(v).Cells(i).ToolTipText = "原值：空值"
 
                         Else
                             ' Byte arrays are compared by content and only get a tooltip, since
                             ' they can't be shown as text.
-                            If OriginalDataInCompare.Rows(RowId1).Item(i - 3).GetType Is GetType(System.Byte()) Then
-                                If Not BytesIsTheSame(DirectCast(UpdatedDataInCompare.Rows(RowId2).Item(i), Byte()), DirectCast(OriginalDataInCompare.Rows(RowId1).Item(i - 3), Byte())) Then
+                            If OriginalDataInCompare.Rows(OriginalRowIndex).Item(i - 3).GetType Is GetType(System.Byte()) Then
+                                If Not BytesIsTheSame(DirectCast(UpdatedDataInCompare.Rows(UpdatedRowIndex).Item(i), Byte()), DirectCast(OriginalDataInCompare.Rows(OriginalRowIndex).Item(i - 3), Byte())) Then
                                     DataGridScanResult.Rows(v).Cells(i).ToolTipText = "已更改"
                                 End If
                             Else
-                                If UpdatedDataInCompare.Rows(RowId2).Item(i) <> OriginalDataInCompare.Rows(RowId1).Item(i - 3) Then
-                                    DataGridScanResult.Rows(v).Cells(i).Style.ForeColor = MyColor
-                                    DataGridScanResult.Rows(v).Cells(i).ToolTipText = "原值：" & OriginalDataInCompare.Rows(RowId1).Item(i - 3)
+                                If UpdatedDataInCompare.Rows(UpdatedRowIndex).Item(i) <> OriginalDataInCompare.Rows(OriginalRowIndex).Item(i - 3) Then
+                                    DataGridScanResult.Rows(v).Cells(i).Style.ForeColor = ModifiedColor
+                                    DataGridScanResult.Rows(v).Cells(i).ToolTipText = "原值：" & OriginalDataInCompare.Rows(OriginalRowIndex).Item(i - 3)
                                 End If
                             End If
                         End If

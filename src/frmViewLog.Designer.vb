@@ -31,7 +31,7 @@ Partial Class frmViewLog
         Me.OperateTime = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Description = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.cmdDelete = New System.Windows.Forms.Button
-        Me.lblTaskList = New System.Windows.Forms.Label
+        Me.lblOperateLog = New System.Windows.Forms.Label
         CType(Me.DataGridOperateLog, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -103,24 +103,24 @@ Partial Class frmViewLog
         Me.cmdDelete.Text = "删除"
         Me.cmdDelete.UseVisualStyleBackColor = True
         '
-        'lblTaskList
+        'lblOperateLog
         '
-        Me.lblTaskList.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.lblOperateLog.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.lblTaskList.AutoSize = True
-        Me.lblTaskList.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.lblTaskList.Location = New System.Drawing.Point(368, 9)
-        Me.lblTaskList.Name = "lblTaskList"
-        Me.lblTaskList.Size = New System.Drawing.Size(77, 12)
-        Me.lblTaskList.TabIndex = 18
-        Me.lblTaskList.Text = "任务操作日志"
+        Me.lblOperateLog.AutoSize = True
+        Me.lblOperateLog.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblOperateLog.Location = New System.Drawing.Point(368, 9)
+        Me.lblOperateLog.Name = "lblOperateLog"
+        Me.lblOperateLog.Size = New System.Drawing.Size(77, 12)
+        Me.lblOperateLog.TabIndex = 18
+        Me.lblOperateLog.Text = "任务操作日志"
         '
         'frmViewLog
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(837, 660)
-        Me.Controls.Add(Me.lblTaskList)
+        Me.Controls.Add(Me.lblOperateLog)
         Me.Controls.Add(Me.cmdDelete)
         Me.Controls.Add(Me.DataGridOperateLog)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
@@ -139,5 +139,5 @@ Partial Class frmViewLog
     Friend WithEvents OperateTime As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Description As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents cmdDelete As System.Windows.Forms.Button
-    Friend WithEvents lblTaskList As System.Windows.Forms.Label
+    Friend WithEvents lblOperateLog As System.Windows.Forms.Label
 End Class
