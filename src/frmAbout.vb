@@ -2,7 +2,7 @@ Public Class frmAbout
 
     Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Replaces the designer's version and edition text on every load.
-        lblDBSyncVersion.Text = "V1.0"
+        lblDBSyncVersion.Text = DBSyncVersion
         lblTrialVersion.Text = "免费版"
     End Sub
 

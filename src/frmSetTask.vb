@@ -95,21 +95,21 @@ L0:
     ' 标签 2 中，源数据表选择事件
     Private Sub ComboSourceTable_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboSourceTable.SelectedIndexChanged
 
-        Dim objCmd As New OleDbConnection
+        Dim objConn As New OleDbConnection
         Dim dt As New DataTable
 
         On Error GoTo L0
 
         ' This handler is also raised when SetTableInfo sets SelectedIndex in code, so the preview
         ' and field map are rebuilt on that path too.
-        objCmd = OpenConn(curSourceDBConnStr)
-        If objCmd Is Nothing Then
+        objConn = OpenConn(curSourceDBConnStr)
+        If objConn Is Nothing Then
         Else
             ' A "]" in the name is doubled so the bracket quoting holds; for example, a]b becomes
             ' [a]]b]. Only 100 rows are read for the preview.
-            dt = GetDataTable("SELECT top 100 * FROM [" + Replace(ComboSourceTable.Text, "]", "]]") + "]", objCmd)
+            dt = GetDataTable("SELECT top 100 * FROM [" + Replace(ComboSourceTable.Text, "]", "]]") + "]", objConn)
             DataGridSource.DataSource = dt  ' 本程序用 datagridview 控件展示表格内容
-            objCmd.Close()
+            objConn.Close()
         End If
 
         SetTablePrompt()
@@ -127,17 +127,17 @@ L0:
     ' 标签 2 中，目标数据表选择事件
     Private Sub ComboTargetTable_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboTargetTable.SelectedIndexChanged
 
-        Dim objCmd As New OleDbConnection
+        Dim objConn As New OleDbConnection
         Dim dt As New DataTable
 
         On Error GoTo L0
 
-        objCmd = OpenConn(curTargetDBConnStr)
-        If objCmd Is Nothing Then
+        objConn = OpenConn(curTargetDBConnStr)
+        If objConn Is Nothing Then
         Else
-            dt = GetDataTable("SELECT top 100 * FROM [" + Replace(ComboTargetTable.Text, "]", "]]") + "]", objCmd)
+            dt = GetDataTable("SELECT top 100 * FROM [" + Replace(ComboTargetTable.Text, "]", "]]") + "]", objConn)
             DataGridTarget.DataSource = dt
-            objCmd.Close()
+            objConn.Close()
         End If
 
         SetTablePrompt()
@@ -182,7 +182,7 @@ L0:
     ' 保存任务设置，向数据库中写入或更新
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
         Dim NewTaskID As Long
-        Dim objCmd As New OleDbConnection
+        Dim objConn As New OleDbConnection
         Dim strCmd As String
         Dim TaskList As New DataTable
         Dim FieldMap As New DataTable
@@ -206,24 +206,24 @@ L0:
 
         ' 指定TaskID为现有任务ID时，更新现有任务信息
         ' 否则新建任务，并返回新建的任务ID
-        objCmd = OpenConn(DBSyncConnStr)    ' DBSyncConnStr 是 DBSync 内部数据库的连接字符串
-        If objCmd Is Nothing Then
+        objConn = OpenConn(DBSyncConnStr)    ' DBSyncConnStr 是 DBSync 内部数据库的连接字符串
+        If objConn Is Nothing Then
             Exit Sub
         Else
             ' 从数据库中获取任务信息，重新保存任务或新建任务都将采用“应用修改并保存”方式。重新保存任务是将数据取出，叠加修改后应用并保存，新建任务是新增空白记录，填写各修改项，并应用保存
             strCmd = "SELECT * FROM [TaskList] Where TaskID=" & TaskID
-            TaskList = GetDataTable(strCmd, objCmd)
+            TaskList = GetDataTable(strCmd, objConn)
             strCmd = "SELECT * FROM [FieldMap] Where TaskID=" & TaskID
-            FieldMap = GetDataTable(strCmd, objCmd)
+            FieldMap = GetDataTable(strCmd, objConn)
 
             If TaskID > 0 Then
                 ' If an existing task's row is not found, the save ends here: nothing is written
                 ' and the form stays open.
                 If TaskList Is Nothing Then
-                    objCmd.Close()
+                    objConn.Close()
                     Exit Sub
                 ElseIf TaskList.Rows.Count <= 0 Then
-                    objCmd.Close()
+                    objConn.Close()
                     Exit Sub
                 End If
                 TaskRow = TaskList.Rows(0)
@@ -236,11 +236,11 @@ L0:
                 strCmd = "SELECT Max(TaskID) as MaxTaskID FROM [TaskList]"
                 ' The new ID is the largest stored ID plus 1. With an empty TaskList the maximum
                 ' is DBNull, so the first task gets 1. For example, stored IDs 3, 5 and 7 give 8.
-                Dim objStr As Object = New OleDbCommand(strCmd, objCmd).ExecuteScalar()     ' 获取最大任务ID，新建任务时，任务ID = 最大任务ID + 1 
-                If IsDBNull(objStr) Then
+                Dim MaxTaskID As Object = New OleDbCommand(strCmd, objConn).ExecuteScalar()     ' 获取最大任务ID，新建任务时，任务ID = 最大任务ID + 1 
+                If IsDBNull(MaxTaskID) Then
                     NewTaskID = 1
                 Else
-                    NewTaskID = objStr + 1
+                    NewTaskID = MaxTaskID + 1
                 End If
 
                 TaskRow = TaskList.NewRow()
@@ -260,9 +260,9 @@ L0:
                 ' reverse, matching the timestamp each branch above sets. A column added to
                 ' SetTaskRowInfo has to be added to both lists as well. TaskID is inserted, but
                 ' for updates it serves only as the key.
-                insCmd = CreateInsertCommand(objCmd, "TaskList", "TaskID,TaskName,SourceDBType,SourceDBConnStr,SourceTable,TargetDBType,TargetDBConnStr,TargetTable,SyncStyle,SyncInsert,SyncDelete,SyncUpdate,SyncRegulation,SyncInterval,IntervalUnit,SQLForSourceRange,SQLForTargetRange,SQLForUpdateSource,SQLForUpdateTarget,CreateTime") ' 创建“新增”记录指令
-                updCmd = CreateUpdateCommand(objCmd, "TaskList", "TaskName,SourceDBType,SourceDBConnStr,SourceTable,TargetDBType,TargetDBConnStr,TargetTable,SyncStyle,SyncInsert,SyncDelete,SyncUpdate,SyncRegulation,SyncInterval,IntervalUnit,SQLForSourceRange,SQLForTargetRange,SQLForUpdateSource,SQLForUpdateTarget,UpdateTime", "TaskID")   ' 创建“更新”记录指令
-                delCmd = CreateDeleteCommand(objCmd, "TaskList", "TaskID")  ' 创建“删除”记录指令
+                insCmd = CreateInsertCommand(objConn, "TaskList", "TaskID,TaskName,SourceDBType,SourceDBConnStr,SourceTable,TargetDBType,TargetDBConnStr,TargetTable,SyncStyle,SyncInsert,SyncDelete,SyncUpdate,SyncRegulation,SyncInterval,IntervalUnit,SQLForSourceRange,SQLForTargetRange,SQLForUpdateSource,SQLForUpdateTarget,CreateTime") ' 创建“新增”记录指令
+                updCmd = CreateUpdateCommand(objConn, "TaskList", "TaskName,SourceDBType,SourceDBConnStr,SourceTable,TargetDBType,TargetDBConnStr,TargetTable,SyncStyle,SyncInsert,SyncDelete,SyncUpdate,SyncRegulation,SyncInterval,IntervalUnit,SQLForSourceRange,SQLForTargetRange,SQLForUpdateSource,SQLForUpdateTarget,UpdateTime", "TaskID")   ' 创建“更新”记录指令
+                delCmd = CreateDeleteCommand(objConn, "TaskList", "TaskID")  ' 创建“删除”记录指令
                 adp.InsertCommand = insCmd
                 adp.UpdateCommand = updCmd  ' Update 的用处在这里
                 adp.DeleteCommand = delCmd
@@ -275,8 +275,8 @@ L0:
                 ' stored row Deleted and adds fresh rows, so only insert and delete commands are
                 ' needed. The delete command is keyed on the ID column, so each old row is removed
                 ' one by one.
-                insCmd = CreateInsertCommand(objCmd, "FieldMap", "TaskID,SourceFieldName,TargetFieldName,PrimaryKey")  ' 创建“新增”记录指令
-                delCmd = CreateDeleteCommand(objCmd, "FieldMap", "ID")
+                insCmd = CreateInsertCommand(objConn, "FieldMap", "TaskID,SourceFieldName,TargetFieldName,PrimaryKey")  ' 创建“新增”记录指令
+                delCmd = CreateDeleteCommand(objConn, "FieldMap", "ID")
                 adp.InsertCommand = insCmd
                 adp.DeleteCommand = delCmd
                 ' Cleared so the TaskList update command is not applied to FieldMap rows. No
@@ -293,7 +293,7 @@ L0:
                 End If
             End Using
 
-            objCmd.Close()  ' 对象操作完成后关闭
+            objConn.Close()  ' 对象操作完成后关闭
         End If
 
         ' This line is reached only after a save. When the internal database cannot be opened,
@@ -303,7 +303,7 @@ L0:
         Exit Sub
 L0:
         LogToFile("frmSetTask", "cmdSave_Click", Err.Description, Err.Number)
-        If Not objCmd Is Nothing Then objCmd.Close()
+        If Not objConn Is Nothing Then objConn.Close()
     End Sub
 
     ' 向任务数据表中更新任务信息
@@ -325,31 +325,31 @@ L0:
         ' SyncStyle 1 means insert everything and 2 means incremental. SetOtherInfo also reads 0
         ' as 1.
         If RadioCopyAndInsert.Checked Then      ' 以下为“同步方式”，分为“全部新增”和“仅同步增量数据”，分别以 1 和 2 表示
-            TaskRow("SyncStyle") = 1
+            TaskRow("SyncStyle") = SyncStyle_CopyAndInsert
         Else
-            TaskRow("SyncStyle") = 2
+            TaskRow("SyncStyle") = SyncStyle_SyncDifference
         End If
         If chkSyncInsert.Checked Then           ' 同步内容：新增、删除和更新
-            TaskRow("SyncInsert") = 1
+            TaskRow("SyncInsert") = Logic_Yes
         Else
-            TaskRow("SyncInsert") = 0
+            TaskRow("SyncInsert") = Logic_No
         End If
         If chkSyncDelete.Checked Then
-            TaskRow("SyncDelete") = 1
+            TaskRow("SyncDelete") = Logic_Yes
         Else
-            TaskRow("SyncDelete") = 0
+            TaskRow("SyncDelete") = Logic_No
         End If
         If chkSyncUpdate.Checked Then
-            TaskRow("SyncUpdate") = 1
+            TaskRow("SyncUpdate") = Logic_Yes
         Else
-            TaskRow("SyncUpdate") = 0
+            TaskRow("SyncUpdate") = Logic_No
         End If
         ' SyncRegulation 1 means run once on demand and 2 means repeat. SetOtherInfo also reads 0
         ' as 1.
         If RadioSyncOnceOnly.Checked Then       ' 以下为“执行频度”
-            TaskRow("SyncRegulation") = 1
+            TaskRow("SyncRegulation") = SyncRegulation_OnceOnly
         Else
-            TaskRow("SyncRegulation") = 2
+            TaskRow("SyncRegulation") = SyncRegulation_Repeat
         End If
         TaskRow("SyncInterval") = txtSyncInterval.Text
         ' IntervalUnit is 1-based. Combo index 0 (seconds) is stored as 1, and index 1 (minutes)
@@ -397,9 +397,9 @@ L0:
                 FieldMapRow("SourceFieldName") = DataGridFieldMap.Rows(X - 1).Cells(0).Value       ' DataGridFieldMap：标签3中的字段对照表，第1列是源字段，第5列是目标字段，第9列是主键字段
                 FieldMapRow("TargetFieldName") = DataGridFieldMap.Rows(X - 1).Cells(4).Value
                 If DataGridFieldMap.Rows(X - 1).Cells(8).Value = True Then
-                    FieldMapRow("PrimaryKey") = 1
+                    FieldMapRow("PrimaryKey") = Logic_Yes
                 Else
-                    FieldMapRow("PrimaryKey") = 0
+                    FieldMapRow("PrimaryKey") = Logic_No
                 End If
                 FieldMap.Rows.Add(FieldMapRow)
             End If
@@ -417,7 +417,7 @@ L0:
         Dim X As Integer
         Dim FlagSelected As Boolean     ' 标记是否选择了源字段对应的目标字段
         Dim FlagKey As Boolean          ' 标记是否选择了主键字段
-        Dim ErrDatatyle As String       ' 标记是否有字段的数据类型不符
+        Dim ErrDataType As String       ' 标记是否有字段的数据类型不符
         Dim ErrBinary As String         ' 标记是否有 Binary 字段与非 Binary 字段对应
         Dim ErrLength As String         ' 标记是否有字段的长度不符
 
@@ -458,7 +458,7 @@ L0:
         ' 检查项目3：标签3中，字段对应关系是否已选择、是否存在可能问题
         FlagSelected = False
         FlagKey = False
-        ErrDatatyle = ""
+        ErrDataType = ""
         ErrBinary = ""
         ErrLength = ""
         For X = 1 To DataGridFieldMap.RowCount
@@ -469,23 +469,23 @@ L0:
 
                 ' 如果所选源字段与目标字段的数据类型不符，给出警告
                 If DataGridFieldMap.Rows(X - 1).Cells(1).Value <> DataGridFieldMap.Rows(X - 1).Cells(5).Value Then
-                    If ErrDatatyle = "" Then
-                        ErrDatatyle = DataGridFieldMap.Rows(X - 1).Cells(0).Value & " " & DataGridFieldMap.Rows(X - 1).Cells(1).Value & " → " & DataGridFieldMap.Rows(X - 1).Cells(4).Value & " " & " " & DataGridFieldMap.Rows(X - 1).Cells(5).Value
+                    If ErrDataType = "" Then
+                        ErrDataType = DataGridFieldMap.Rows(X - 1).Cells(0).Value & " " & DataGridFieldMap.Rows(X - 1).Cells(1).Value & " → " & DataGridFieldMap.Rows(X - 1).Cells(4).Value & " " & " " & DataGridFieldMap.Rows(X - 1).Cells(5).Value
                     Else
-                        ErrDatatyle = ErrDatatyle & vbCrLf & DataGridFieldMap.Rows(X - 1).Cells(0).Value & " " & DataGridFieldMap.Rows(X - 1).Cells(1).Value & " → " & DataGridFieldMap.Rows(X - 1).Cells(4).Value & " " & " " & DataGridFieldMap.Rows(X - 1).Cells(5).Value
+                        ErrDataType = ErrDataType & vbCrLf & DataGridFieldMap.Rows(X - 1).Cells(0).Value & " " & DataGridFieldMap.Rows(X - 1).Cells(1).Value & " → " & DataGridFieldMap.Rows(X - 1).Cells(4).Value & " " & " " & DataGridFieldMap.Rows(X - 1).Cells(5).Value
                     End If
-                    Dim FlagBinary1 As Boolean = False
-                    Dim FlagBinary2 As Boolean = False
+                    Dim FlagSourceBinary As Boolean = False
+                    Dim FlagTargetBinary As Boolean = False
                     ' "Binary" matches anywhere in the name, so "VarBinary" and "LongVarBinary"
                     ' count as binary too. This check runs only inside the mismatch branch, so two
                     ' fields of the same binary type pass.
                     If InStr(1, DataGridFieldMap.Rows(X - 1).Cells(1).Value, "Binary") > 0 Then  ' 检查源字段、目标字段是否为 Binary 类型
-                        FlagBinary1 = True
+                        FlagSourceBinary = True
                     End If
                     If InStr(1, DataGridFieldMap.Rows(X - 1).Cells(5).Value, "Binary") > 0 Then
-                        FlagBinary2 = True
+                        FlagTargetBinary = True
                     End If
-                    If FlagBinary1 <> FlagBinary2 Then      ' 一方为 Binary、另一方不是时，无法同步，不允许保存
+                    If FlagSourceBinary <> FlagTargetBinary Then      ' 一方为 Binary、另一方不是时，无法同步，不允许保存
                         If ErrBinary = "" Then
                             ErrBinary = DataGridFieldMap.Rows(X - 1).Cells(0).Value & " " & DataGridFieldMap.Rows(X - 1).Cells(1).Value & " → " & DataGridFieldMap.Rows(X - 1).Cells(4).Value & " " & " " & DataGridFieldMap.Rows(X - 1).Cells(5).Value
                         Else
@@ -537,9 +537,9 @@ L0:
             Exit Function
         End If
 
-        If ErrDatatyle <> "" Then
+        If ErrDataType <> "" Then
             ' 如果用户所对应的字段的数据类型不符，给出警告，用户确定 Yes 可保存设置，选择 No 则取消保存
-            If MessageBox.Show("以下字段的数据类型不匹配，有可能无法同步：" + vbCrLf + ErrDatatyle + vbCrLf + vbCrLf + "实际能否同步，要看源数据是否能存入目标字段。比如，源数据 123、456 可以存入数值型目标字段，而 ABC、EFG 会因无法存入而报错。" + vbCrLf + vbCrLf + "您确定要这样对应吗？", "提示", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.No Then
+            If MessageBox.Show("以下字段的数据类型不匹配，有可能无法同步：" + vbCrLf + ErrDataType + vbCrLf + vbCrLf + "实际能否同步，要看源数据是否能存入目标字段。比如，源数据 123、456 可以存入数值型目标字段，而 ABC、EFG 会因无法存入而报错。" + vbCrLf + vbCrLf + "您确定要这样对应吗？", "提示", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.No Then
                 Exit Function
             End If
         End If
@@ -585,7 +585,7 @@ L0:
 
     ' 测试数据库连接
     Public Sub TryDBConn(ByVal ConnStr As String)
-        Dim objCmd As New OleDbConnection
+        Dim objConn As New OleDbConnection
 
         On Error GoTo L0
 
@@ -600,24 +600,24 @@ L0:
             ConnStr = ConnStr + ";"
         End If
 
-        objCmd.ConnectionString = ConnStr
+        objConn.ConnectionString = ConnStr
         ' Open throws on a bad string or an unreachable server. The handler at L0 then shows
         ' Err.Description and closes the connection if it is open.
-        objCmd.Open()
-        If objCmd.State <> ConnectionState.Open Then
+        objConn.Open()
+        If objConn.State <> ConnectionState.Open Then
             Exit Sub
         Else
             MessageBox.Show("数据库连接成功。", "提示", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
-        objCmd.Close()
+        objConn.Close()
 
 
         Exit Sub
 L0:
         MessageBox.Show(Err.Description, "出错", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Err.Clear()
-        If objCmd.State = ConnectionState.Open Then
-            objCmd.Close()
+        If objConn.State = ConnectionState.Open Then
+            objConn.Close()
         End If
     End Sub
 
@@ -626,7 +626,7 @@ L0:
         ' 从TaskID中获取任务信息
         ' 将数据库中任务信息赋予变量，然后传入各设置函数
 
-        Dim objCmd As New OleDbConnection
+        Dim objConn As New OleDbConnection
         Dim strCmd As String
         Dim dt As New DataTable
 
@@ -636,19 +636,19 @@ L0:
         TaskName = ""
         ' These defaults serve both a new task and any column stored as DBNull: a once-only full
         ' copy, insert and update ticked, delete not, and an interval of 10 with unit 2 (minutes).
-        SourceDBType = 1
+        SourceDBType = DBType_Access
         SourceDBConnStr = ""
         SourceTable = ""
-        TargetDBType = 1
+        TargetDBType = DBType_Access
         TargetDBConnStr = ""
         TargetTable = ""
-        SyncStyle = 1
-        SyncInsert = 1
-        SyncDelete = 0
-        SyncUpdate = 1
-        SyncRegulation = 1
+        SyncStyle = SyncStyle_CopyAndInsert
+        SyncInsert = Logic_Yes
+        SyncDelete = Logic_No
+        SyncUpdate = Logic_Yes
+        SyncRegulation = SyncRegulation_OnceOnly
         SyncInterval = 10
-        IntervalUnit = 2
+        IntervalUnit = IntervalUnit_Minutes
         SQLForSourceRange = ""
         SQLForTargetRange = ""
         SQLForUpdateSource = ""
@@ -660,14 +660,14 @@ L0:
         End If
 
         ' 连接数据库 
-        objCmd = OpenConn(DBSyncConnStr)
-        If objCmd Is Nothing Then
+        objConn = OpenConn(DBSyncConnStr)
+        If objConn Is Nothing Then
             Exit Sub
         End If
 
         ' 从任务设置表中获取任务信息
         strCmd = "SELECT * FROM [TaskList] Where TaskID=" & TaskID
-        dt = GetDataTable(strCmd, objCmd)
+        dt = GetDataTable(strCmd, objConn)
         If dt Is Nothing Then
         ElseIf dt.Rows.Count > 0 Then
             If IsDBNull(dt.Rows(0)("TaskName")) Then
@@ -751,9 +751,9 @@ L0:
         End If
 
         strCmd = "SELECT * FROM [FieldMap] Where TaskID=" & TaskID
-        FieldMapTable = GetDataTable(strCmd, objCmd)
+        FieldMapTable = GetDataTable(strCmd, objConn)
 
-        objCmd.Close()
+        objConn.Close()
 
         Exit Sub
 L0:
@@ -846,7 +846,7 @@ L0:
     Private Sub SetTableInfo(ByVal strSourceDB As String, ByVal strTargetDB As String, ByVal strSourceTable As String, ByVal strTargetTable As String)
 
         Dim X As Integer
-        Dim objCmd As New OleDbConnection
+        Dim objConn As New OleDbConnection
         Dim dtTables As New DataTable       ' datatable 与 dataset 不同，datatable 是一个表，dataset是所有表的集合，ds 可包含多个 dt
         Dim dtSource As New DataTable      ' 源数据表
         Dim dtTarget As New DataTable      ' 目标数据表
@@ -868,11 +868,11 @@ L0:
         ' The OK flags drive SetTablePrompt. They become True only once OpenConn returns a
         ' connection.
         SourceDBConnStrOK = False           ' 连接成功标记
-        objCmd = OpenConn(curSourceDBConnStr)
-        If objCmd Is Nothing Then
+        objConn = OpenConn(curSourceDBConnStr)
+        If objConn Is Nothing Then
         Else
             SourceDBConnStrOK = True
-            dtTables = objCmd.GetSchema("Tables")                                   ' 获取表，返回类型为 datatable
+            dtTables = objConn.GetSchema("Tables")                                   ' 获取表，返回类型为 datatable
             For X = 1 To dtTables.Rows.Count
                 ' TABLE_TYPE is compared in lower case, so only plain tables are listed; views and
                 ' system tables are left out.
@@ -890,26 +890,26 @@ L0:
                 ' below is loaded only when a match was actually selected.
                 ComboSourceTable.SelectedIndex = GetSelectedIndex(curSourceTable, ComboSourceTable)
                 If ComboSourceTable.SelectedIndex <> -1 Then            ' 设置源数据表的下拉列表默认值，并查询数据填入源数据表的 datagridview 控件中
-                    dtSource = GetDataTable("SELECT top 100 * FROM [" + Replace(curSourceTable, "]", "]]") + "]", objCmd)
+                    dtSource = GetDataTable("SELECT top 100 * FROM [" + Replace(curSourceTable, "]", "]]") + "]", objConn)
                     DataGridSource.DataSource = dtSource
                 End If
             End If
 
-            objCmd.Close()
+            objConn.Close()
         End If
 
         curTargetDBConnStr = strTargetDB    ' 与源数据库内容基本相同
         curTargetTable = strTargetTable
         TargetDBConnStrOK = False
-        objCmd = OpenConn(curTargetDBConnStr)
-        If objCmd Is Nothing Then
+        objConn = OpenConn(curTargetDBConnStr)
+        If objConn Is Nothing Then
             ' If the target connection fails, the method ends here and the target list stays
             ' empty.
             Exit Sub
         Else
             TargetDBConnStrOK = True
         End If
-        dtTables = objCmd.GetSchema("Tables")
+        dtTables = objConn.GetSchema("Tables")
         For X = 1 To dtTables.Rows.Count
             If LCase(Trim(dtTables.Rows(X - 1)("TABLE_TYPE"))) = "table" Then
                 If IsDBNull(dtTables.Rows(X - 1)("TABLE_NAME")) Then
@@ -923,11 +923,11 @@ L0:
         Else
             ComboTargetTable.SelectedIndex = GetSelectedIndex(curTargetTable, ComboTargetTable)
             If ComboTargetTable.SelectedIndex <> -1 Then
-                dtTarget = GetDataTable("SELECT top 100 * FROM [" + Replace(curTargetTable, "]", "]]") + "]", objCmd)
+                dtTarget = GetDataTable("SELECT top 100 * FROM [" + Replace(curTargetTable, "]", "]]") + "]", objConn)
                 DataGridTarget.DataSource = dtTarget
             End If
         End If
-        objCmd.Close()
+        objConn.Close()
 
         Exit Sub
 L0:
@@ -937,7 +937,7 @@ L0:
     ' 设置“3、选择字段对应关系”中的默认值
     Private Sub SetFieldMapInfo(ByVal strSourceDB As String, ByVal strTargetDB As String, ByVal strSourceTable As String, ByVal strTargetTable As String)
         Dim X As Integer
-        Dim objCmd As New OleDbConnection
+        Dim objConn As New OleDbConnection
         Dim strCmd As String
         Dim pk As String = ""
         Dim strArr() As String
@@ -979,31 +979,31 @@ L0:
 
         ' 连接数据库并获取源数据表字段结构，第3元素是指定的表名，其余为默认值
         SourceDBConnStrOK = False
-        objCmd = OpenConn(curSourceDBConnStr)
-        If objCmd Is Nothing Then
+        objConn = OpenConn(curSourceDBConnStr)
+        If objConn Is Nothing Then
         Else
             SourceDBConnStrOK = True
             ' The restrictions for "Columns" are catalog, schema, table and column. Nothing leaves
             ' a position unrestricted, so only the table name filters.
             strArr = {Nothing, Nothing, curSourceTable, Nothing}    ' 注意指定多个参数的方法
-            SourceFields = objCmd.GetSchema("Columns", strArr)
-            pk = GetPrimaryKey(curSourceTable, objCmd)              ' 获取主键字段
+            SourceFields = objConn.GetSchema("Columns", strArr)
+            pk = GetPrimaryKey(curSourceTable, objConn)              ' 获取主键字段
             ' GetSchema returns columns in no guaranteed order. Sorting the DefaultView does not
             ' reorder Rows, so ToTable copies the sorted view back into SourceFields, and the grid
             ' rows then follow the table's column order.
             SourceFields.DefaultView.Sort = "ORDINAL_POSITION ASC"  ' 将字段按位置序号排序，将排序后的表备份到 SourceFields 中
             SourceFields = SourceFields.DefaultView.ToTable()
-            objCmd.Close()
+            objConn.Close()
         End If
 
         ' 连接数据库并获取目标数据表字段结构，基本同上
         TargetDBConnStrOK = False
-        objCmd = OpenConn(curTargetDBConnStr)
-        If objCmd Is Nothing Then
+        objConn = OpenConn(curTargetDBConnStr)
+        If objConn Is Nothing Then
         Else
             TargetDBConnStrOK = True
             strArr = {Nothing, Nothing, strTargetTable, Nothing}
-            TargetFields = objCmd.GetSchema("Columns", strArr)
+            TargetFields = objConn.GetSchema("Columns", strArr)
             TargetFields.DefaultView.Sort = "ORDINAL_POSITION ASC"
             TargetFields = TargetFields.DefaultView.ToTable()
             ' The blank first item lets the user unmap a field. Rows left blank are skipped on
@@ -1012,18 +1012,18 @@ L0:
             For Each dr As DataRow In TargetFields.Rows
                 Target_COLUMN_NAME.Items.Add(dr("COLUMN_NAME"))
             Next
-            objCmd.Close()
+            objConn.Close()
         End If
 
         ' 获取数据库中保存的字段映射设置
-        objCmd = OpenConn(DBSyncConnStr)
-        If objCmd Is Nothing Then
+        objConn = OpenConn(DBSyncConnStr)
+        If objConn Is Nothing Then
         Else
             ' A new task's TaskID of 0 matches no rows, which sends the loop below to name
             ' matching.
             strCmd = "SELECT * FROM [FieldMap] Where [TaskID]=" & TaskID            ' 任务在 DBSync 内部数据库中都有一个唯一任务ID，新建任务时检索不到已有记录
-            FieldMapInDB = GetDataTable(strCmd, objCmd)
-            objCmd.Close()
+            FieldMapInDB = GetDataTable(strCmd, objConn)
+            objConn.Close()
         End If
 
         ' 将源数据表中的字段、目标数据表中的字段写入 DataGridFieldMap 中
@@ -1087,7 +1087,7 @@ L0:
                 ' That lookup searches pk for "[name]", so a column named ID does not match inside
                 ' "[OrderID]".
                 If AlreadyInFieldMap = True Then
-                    If Not IsDBNull(AlreadyInFieldMapInDB(0)("PrimaryKey")) AndAlso AlreadyInFieldMapInDB(0)("PrimaryKey") = 1 Then
+                    If Not IsDBNull(AlreadyInFieldMapInDB(0)("PrimaryKey")) AndAlso AlreadyInFieldMapInDB(0)("PrimaryKey") = Logic_Yes Then
                         DataGridFieldMap.Rows(X).Cells(8).Value = True  ' 直接获取数据库中保存的状态，上次是什么这次就是什么
                     Else
                         DataGridFieldMap.Rows(X).Cells(8).Value = False
@@ -1111,41 +1111,41 @@ L0:
 
         ' Values not handled here leave the controls unchanged. Setting Checked also raises the
         ' radio handlers, which set Enabled the same way and refresh the tab 4 prompt.
-        If SyncStyle = 0 Or SyncStyle = 1 Then      ' 同步方式，代码 0 和 1 都是“全部新增”
+        If SyncStyle = 0 Or SyncStyle = SyncStyle_CopyAndInsert Then      ' 同步方式，代码 0 和 1 都是“全部新增”
             RadioCopyAndInsert.Checked = True
             RadioSyncDifference.Checked = False
             chkSyncInsert.Enabled = False
             chkSyncDelete.Enabled = False
             chkSyncUpdate.Enabled = False
-        ElseIf SyncStyle = 2 Then
+        ElseIf SyncStyle = SyncStyle_SyncDifference Then
             RadioCopyAndInsert.Checked = False
             RadioSyncDifference.Checked = True
             chkSyncInsert.Enabled = True
             chkSyncDelete.Enabled = True
             chkSyncUpdate.Enabled = True
         End If
-        If SyncInsert = 0 Then
+        If SyncInsert = Logic_No Then
             chkSyncInsert.Checked = False
-        ElseIf SyncInsert = 1 Then
+        ElseIf SyncInsert = Logic_Yes Then
             chkSyncInsert.Checked = True
         End If
-        If SyncDelete = 0 Then
+        If SyncDelete = Logic_No Then
             chkSyncDelete.Checked = False
-        ElseIf SyncDelete = 1 Then
+        ElseIf SyncDelete = Logic_Yes Then
             chkSyncDelete.Checked = True
         End If
-        If SyncUpdate = 0 Then
+        If SyncUpdate = Logic_No Then
             chkSyncUpdate.Checked = False
-        ElseIf SyncUpdate = 1 Then
+        ElseIf SyncUpdate = Logic_Yes Then
             chkSyncUpdate.Checked = True
         End If
 
-        If SyncRegulation = 0 Or SyncRegulation = 1 Then    ' 同步频度类似，0、1 都是指只执行一次
+        If SyncRegulation = 0 Or SyncRegulation = SyncRegulation_OnceOnly Then    ' 同步频度类似，0、1 都是指只执行一次
             RadioSyncOnceOnly.Checked = True
             RadioSyncRepeat.Checked = False
             txtSyncInterval.Enabled = False
             ComboIntervalUnit.Enabled = False
-        ElseIf SyncRegulation = 2 Then
+        ElseIf SyncRegulation = SyncRegulation_Repeat Then
             RadioSyncOnceOnly.Checked = False
             RadioSyncRepeat.Checked = True
             txtSyncInterval.Enabled = True
@@ -1212,7 +1212,7 @@ L0:
     Private Sub cmdTestSQLForSourceRange_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdTestSQLForSourceRange.Click
         Dim ConnStr As String
         Dim strSQL As String
-        Dim objCmd As New OleDbConnection
+        Dim objConn As New OleDbConnection
         Dim dt As DataTable
 
         On Error GoTo L0
@@ -1232,28 +1232,28 @@ L0:
             ConnStr = ConnStr + ";"                             ' 连接字符串自动加上 ; 号结束
         End If
 
-        objCmd.ConnectionString = ConnStr            ' 连接数据库
-        objCmd.Open()
-        If objCmd.State <> ConnectionState.Open Then
+        objConn.ConnectionString = ConnStr            ' 连接数据库
+        objConn.Open()
+        If objConn.State <> ConnectionState.Open Then
             Exit Sub        ' 如果数据库没有成功连接，退出
         Else
             ' The whole result is read just to count it, so every matching row is loaded to show
             ' one number.
-            dt = GetDataTable(strSQL, objCmd)           ' 成功连接数据库后，执行用户所写的 SELECT 语句
+            dt = GetDataTable(strSQL, objConn)           ' 成功连接数据库后，执行用户所写的 SELECT 语句
             If dt Is Nothing Then
                 MessageBox.Show("读取数据失败，请检查 SQL 语句及源数据库的连接字符串。", "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
                 MessageBox.Show("读取数据成功，该 SQL 语句限定参与同步的记录数为：" & dt.Rows.Count, "提示", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         End If
-        objCmd.Close()              ' 关闭数据库
+        objConn.Close()              ' 关闭数据库
 
         Exit Sub
 L0:
         MessageBox.Show(Err.Description, "出错", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Err.Clear()
-        If objCmd.State = ConnectionState.Open Then
-            objCmd.Close()
+        If objConn.State = ConnectionState.Open Then
+            objConn.Close()
         End If
     End Sub
 
@@ -1262,7 +1262,7 @@ L0:
         Dim X As Integer
         Dim ConnStr As String
         Dim strSQL() As String
-        Dim objCmd As New OleDbConnection
+        Dim objConn As New OleDbConnection
         Dim cmd As New OleDbCommand
 
         On Error GoTo L0
@@ -1281,30 +1281,30 @@ L0:
             ConnStr = ConnStr + ";"
         End If
 
-        objCmd.ConnectionString = ConnStr
-        objCmd.Open()
+        objConn.ConnectionString = ConnStr
+        objConn.Open()
         strSQL = Split(txtSQLForUpdateSource.Text, ";")     ' 用分号将语句分成数组，用户可能同时测试多条 update 语句，逐条执行之
         ' These statements really run and are not rolled back, so testing changes the source
         ' database. The text is split at every semicolon, including one inside a quoted value. An
         ' error stops the remaining statements, while the earlier ones stay applied.
         For X = LBound(strSQL) To UBound(strSQL)    ' 逐条执行 update 语句，跳过空白语句（如最后一条语句结尾有分号）
             If Trim(strSQL(X)) = "" Then
-            ElseIf objCmd.State = ConnectionState.Open Then
-                cmd.Connection = objCmd
+            ElseIf objConn.State = ConnectionState.Open Then
+                cmd.Connection = objConn
                 cmd.CommandText = strSQL(X)
                 cmd.ExecuteNonQuery()       ' ExecuteNonQuery 供 insert、update、delete 等非 select 语句使用
             End If
         Next
         MessageBox.Show("SQL 语句执行成功。", "提示", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-        objCmd.Close()
+        objConn.Close()
 
         Exit Sub
 L0:
         MessageBox.Show(Err.Description, "出错", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Err.Clear()
-        If objCmd.State = ConnectionState.Open Then
-            objCmd.Close()
+        If objConn.State = ConnectionState.Open Then
+            objConn.Close()
         End If
     End Sub
 
@@ -1315,7 +1315,7 @@ L0:
         Dim X As Integer
         Dim ConnStr As String
         Dim strSQL() As String
-        Dim objCmd As New OleDbConnection
+        Dim objConn As New OleDbConnection
         Dim cmd As New OleDbCommand
 
         On Error GoTo L0
@@ -1334,29 +1334,29 @@ L0:
             ConnStr = ConnStr + ";"
         End If
 
-        objCmd.ConnectionString = ConnStr
-        objCmd.Open()
+        objConn.ConnectionString = ConnStr
+        objConn.Open()
         strSQL = Split(txtSQLForUpdateTarget.Text, ";")
         ' Same rules as the source version: the statements really run against the target database
         ' and stay applied.
         For X = LBound(strSQL) To UBound(strSQL)
             If Trim(strSQL(X)) = "" Then
-            ElseIf objCmd.State = ConnectionState.Open Then
-                cmd.Connection = objCmd
+            ElseIf objConn.State = ConnectionState.Open Then
+                cmd.Connection = objConn
                 cmd.CommandText = strSQL(X)
                 cmd.ExecuteNonQuery()
             End If
         Next
         MessageBox.Show("SQL 语句执行成功。", "提示", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-        objCmd.Close()
+        objConn.Close()
 
         Exit Sub
 L0:
         MessageBox.Show(Err.Description, "出错", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Err.Clear()
-        If objCmd.State = ConnectionState.Open Then
-            objCmd.Close()
+        If objConn.State = ConnectionState.Open Then
+            objConn.Close()
         End If
     End Sub
 
@@ -1365,7 +1365,7 @@ L0:
     Private Sub cmdTestSQLForTargetRange_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdTestSQLForTargetRange.Click
         Dim ConnStr As String
         Dim strSQL As String
-        Dim objCmd As New OleDbConnection
+        Dim objConn As New OleDbConnection
         Dim dt As DataTable
 
         On Error GoTo L0
@@ -1385,26 +1385,26 @@ L0:
             ConnStr = ConnStr + ";"                             ' 连接字符串自动加上 ; 号结束
         End If
 
-        objCmd.ConnectionString = ConnStr            ' 连接数据库
-        objCmd.Open()
-        If objCmd.State <> ConnectionState.Open Then
+        objConn.ConnectionString = ConnStr            ' 连接数据库
+        objConn.Open()
+        If objConn.State <> ConnectionState.Open Then
             Exit Sub        ' 如果数据库没有成功连接，退出
         Else
-            dt = GetDataTable(strSQL, objCmd)           ' 成功连接数据库后，执行用户所写的 SELECT 语句
+            dt = GetDataTable(strSQL, objConn)           ' 成功连接数据库后，执行用户所写的 SELECT 语句
             If dt Is Nothing Then
                 MessageBox.Show("读取数据失败，请检查 SQL 语句及目标数据库的连接字符串。", "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
                 MessageBox.Show("读取数据成功，该 SQL 语句限定参与同步的记录数为：" & dt.Rows.Count, "提示", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         End If
-        objCmd.Close()              ' 关闭数据库
+        objConn.Close()              ' 关闭数据库
 
         Exit Sub
 L0:
         MessageBox.Show(Err.Description, "出错", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Err.Clear()
-        If objCmd.State = ConnectionState.Open Then
-            objCmd.Close()
+        If objConn.State = ConnectionState.Open Then
+            objConn.Close()
         End If
     End Sub
 
