@@ -72,8 +72,8 @@ Public Class clsTask
         Dim TargetFields As String
         Dim SourcePrimaryKeyFields As String
         Dim TargetPrimaryKeyFields As String
-        Dim SourcePrimaryFields As String
-        Dim TargetPrimaryFields As String
+        Dim SourceSelectFields As String
+        Dim TargetSelectFields As String
         Dim SourceConnObj As New OleDbConnection
         Dim TargetConnObj As New OleDbConnection
 
@@ -92,11 +92,11 @@ Public Class clsTask
             TargetFields = ""
             SourcePrimaryKeyFields = ""
             TargetPrimaryKeyFields = ""
-            SourcePrimaryFields = ""
-            TargetPrimaryFields = ""
+            SourceSelectFields = ""
+            TargetSelectFields = ""
 
             ' SyncStyle stays 1 if the task row cannot be read.
-            SyncStyle = 1
+            SyncStyle = SyncStyle_CopyAndInsert
 
             '获得数据库连接对象
             ConnObj = OpenConn(DBSyncConnStr)
@@ -156,22 +156,22 @@ Public Class clsTask
                         End If
 
                         '校验都用主键；增量插入则用所有字段
-                        If SyncStyle = 2 Then
+                        If SyncStyle = SyncStyle_SyncDifference Then
                             '如果是增量，且只删除，则源、目标都只用到主健
-                            If SyncInsert = 0 AndAlso SyncDelete = 1 AndAlso SyncUpdate = 0 Then
+                            If SyncInsert = Logic_No AndAlso SyncDelete = Logic_Yes AndAlso SyncUpdate = Logic_No Then
                                 ' CheckTask does not load SyncInsert, SyncDelete or SyncUpdate.
                                 ' They keep the values of the last Sync or Compare on this
                                 ' instance, or 0 on a new one, so here the full field list is
                                 ' usually checked.
-                                SourcePrimaryFields = SourcePrimaryKeyFields
-                                TargetPrimaryFields = TargetPrimaryKeyFields
+                                SourceSelectFields = SourcePrimaryKeyFields
+                                TargetSelectFields = TargetPrimaryKeyFields
                             Else
-                                SourcePrimaryFields = SourceFields
-                                TargetPrimaryFields = TargetFields
+                                SourceSelectFields = SourceFields
+                                TargetSelectFields = TargetFields
                             End If
                         Else
-                            SourcePrimaryFields = SourceFields
-                            TargetPrimaryFields = TargetFields
+                            SourceSelectFields = SourceFields
+                            TargetSelectFields = TargetFields
                         End If
                     End If
                 End If
@@ -185,7 +185,7 @@ Public Class clsTask
                 Exit Function
             End If
 
-            If SyncStyle = 2 Then
+            If SyncStyle = SyncStyle_SyncDifference Then
                 If SourcePrimaryKeyFields = "" OrElse TargetPrimaryKeyFields = "" Then
                     MessageBox.Show("同步方式是增量同步，但缺少主健字段，请检查任务设置。", "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Function
@@ -202,9 +202,9 @@ Public Class clsTask
                 If Not (SourceSQL = "") Then
                     ' "where 1<0" returns no rows, so this only checks that the range SQL, the
                     ' column names and the ORDER BY are accepted, without reading any data.
-                    SqlStr = "SELECT " & SourcePrimaryFields & " FROM (" & SourceSQL & ") a where 1<0"
+                    SqlStr = "SELECT " & SourceSelectFields & " FROM (" & SourceSQL & ") a where 1<0"
                 Else
-                    SqlStr = "SELECT " & SourcePrimaryFields & " FROM [" & SourceTable & "] where 1<0"
+                    SqlStr = "SELECT " & SourceSelectFields & " FROM [" & SourceTable & "] where 1<0"
                 End If
                 If SourcePrimaryKeyFields <> "" Then
                     '只检查主健字段的数据类型兼容即可
@@ -230,7 +230,7 @@ Public Class clsTask
             Else
                 ' Full sync ignores SQLForTargetRange, because rows are written to the table
                 ' itself. The table must accept the full target field list.
-                If SyncStyle = 1 Then
+                If SyncStyle = SyncStyle_CopyAndInsert Then
                     '全量同步，目标读取方式与源不同，不考虑目标的 SQL 设置(只要表名即可），否则插入数据时不需要排序
                     SqlStr = "SELECT " & TargetFields & " FROM [" & TargetTable & "] where 1<0"
                 Else
@@ -301,7 +301,6 @@ Public Class clsTask
     Public Sub Sync()
 
         Dim i As Long
-        Dim sSQL As String
         Dim ConnObj As New OleDbConnection
         Dim DataObj As New DataTable
         Dim SqlStr As String
@@ -315,12 +314,12 @@ Public Class clsTask
         Dim TargetFields As String
         Dim SourcePrimaryKeyFields As String
         Dim TargetPrimaryKeyFields As String
-        Dim SourcePrimaryFields As String
-        Dim TargetPrimaryFields As String
+        Dim SourceSelectFields As String
+        Dim TargetSelectFields As String
         Dim TargetOtherFields As String
         Dim SourceConnObj As New OleDbConnection
         Dim TargetConnObj As New OleDbConnection
-        Dim UpdateConnObj As New OleDbCommand
+        Dim UpdateSQLCommand As New OleDbCommand
         Dim DataRow As DataRow
 
         Try
@@ -335,14 +334,14 @@ Public Class clsTask
             TargetFields = ""
             SourcePrimaryKeyFields = ""
             TargetPrimaryKeyFields = ""
-            SourcePrimaryFields = ""
-            TargetPrimaryFields = ""
+            SourceSelectFields = ""
+            TargetSelectFields = ""
             TargetOtherFields = ""
 
-            SyncStyle = 1
-            SyncInsert = 0
-            SyncDelete = 0
-            SyncUpdate = 0
+            SyncStyle = SyncStyle_CopyAndInsert
+            SyncInsert = Logic_No
+            SyncDelete = Logic_No
+            SyncUpdate = Logic_No
 
             ' TaskIndex selects this task's slot in TaskSyncInfo. OnRowUpdated uses the same slot,
             ' so it must be set before any SubmitToTarget.
@@ -430,22 +429,22 @@ Public Class clsTask
                         End If
 
                         '校验都用主键；增量插入则用所有字段
-                        If SyncStyle = 2 Then
+                        If SyncStyle = SyncStyle_SyncDifference Then
                             '如果是增量，且只删除，则源、目标都只用到主健
-                            If SyncInsert = 0 AndAlso SyncDelete = 1 AndAlso SyncUpdate = 0 Then
+                            If SyncInsert = Logic_No AndAlso SyncDelete = Logic_Yes AndAlso SyncUpdate = Logic_No Then
                                 ' Delete-only reads just the key columns. With SyncInsert and
                                 ' SyncUpdate at 0, no row is copied into AddedData or ModifiedData
                                 ' and no non-key column is compared, so the narrower select is
                                 ' enough.
-                                SourcePrimaryFields = SourcePrimaryKeyFields
-                                TargetPrimaryFields = TargetPrimaryKeyFields
+                                SourceSelectFields = SourcePrimaryKeyFields
+                                TargetSelectFields = TargetPrimaryKeyFields
                             Else
-                                SourcePrimaryFields = SourceFields
-                                TargetPrimaryFields = TargetFields
+                                SourceSelectFields = SourceFields
+                                TargetSelectFields = TargetFields
                             End If
                         Else
-                            SourcePrimaryFields = SourceFields
-                            TargetPrimaryFields = TargetFields
+                            SourceSelectFields = SourceFields
+                            TargetSelectFields = TargetFields
                         End If
                     End If
                 End If
@@ -468,19 +467,19 @@ Public Class clsTask
             End If
 
             '记录同步状态为“同步中”
-            TaskSyncInfo(TaskIndex).Status = 2
-            TaskSyncInfo(TaskIndex).StatusDesc = SyncStatusDesc(2)
+            TaskSyncInfo(TaskIndex).Status = TaskStatus_Reading
+            TaskSyncInfo(TaskIndex).StatusDesc = SyncStatusDesc(TaskStatus_Reading)
             TaskSyncInfo(TaskIndex).StartTime = Now()
             TaskSyncInfo(TaskIndex).StopTime = Date.MinValue
             TaskSyncInfo(TaskIndex).NextStartTime = Date.MinValue
-            LogOperation(TaskID, 4, "")
+            LogOperation(TaskID, StartSync, "")
 
             '从源数据库获取数据，准备扫描
             SourceConnObj = OpenConn(DataObj.Rows(0).Item("SourceDBConnStr"))
             If Not (SourceSQL = "") Then
-                SqlStr = "SELECT " & SourcePrimaryFields & " FROM (" & SourceSQL & ") a"
+                SqlStr = "SELECT " & SourceSelectFields & " FROM (" & SourceSQL & ") a"
             Else
-                SqlStr = "SELECT " & SourcePrimaryFields & " FROM [" & SourceTable & "]"
+                SqlStr = "SELECT " & SourceSelectFields & " FROM [" & SourceTable & "]"
             End If
             '统计总笔数
             TaskSyncInfo(TaskIndex).SourceRowCount = GetDataScalar("select count(*) from (" & SqlStr & ") b ", SourceConnObj)
@@ -496,15 +495,15 @@ Public Class clsTask
 
             ' Full sync reads no target rows, because "where 1<0" is never true. TargetRowCount is
             ' 0, and only inserts are queued. This method does not remove existing target rows.
-            If SyncStyle = 1 Then
+            If SyncStyle = SyncStyle_CopyAndInsert Then
                 '全量同步
-                SqlStr = "SELECT " & TargetPrimaryFields & " FROM [" & TargetTable & "] where 1<0"
+                SqlStr = "SELECT " & TargetSelectFields & " FROM [" & TargetTable & "] where 1<0"
             Else
                 '增量同步
                 If Not (TargetSQL = "") Then
-                    SqlStr = "SELECT " & TargetPrimaryFields & " FROM (" & TargetSQL & ") a"
+                    SqlStr = "SELECT " & TargetSelectFields & " FROM (" & TargetSQL & ") a"
                 Else
-                    SqlStr = "SELECT " & TargetPrimaryFields & " FROM [" & TargetTable & "]"
+                    SqlStr = "SELECT " & TargetSelectFields & " FROM [" & TargetTable & "]"
                 End If
             End If
             '统计总笔数
@@ -516,7 +515,7 @@ Public Class clsTask
 
             ' The three buffers take the column layout of this zero-row select.
             ' CopySourceRowToTarget and CopyTargetRowToTarget can then fill them by position.
-            SqlStr = "SELECT " & TargetPrimaryFields & " FROM [" & TargetTable & "] where 1<0"
+            SqlStr = "SELECT " & TargetSelectFields & " FROM [" & TargetTable & "] where 1<0"
             AddedData = GetDataTable(SqlStr, TargetConnObj)
             DeletedData = GetDataTable(SqlStr, TargetConnObj)
             ModifiedData = GetDataTable(SqlStr, TargetConnObj)
@@ -526,10 +525,10 @@ Public Class clsTask
             UpdateCommand = CreateUpdateCommand(TargetConnObj, TargetTable, TargetOtherFields, TargetPrimaryKeyFields)
             DeleteCommand = CreateDeleteCommand(TargetConnObj, TargetTable, TargetPrimaryKeyFields)
 
-            TaskSyncInfo(TaskIndex).Status = 3
+            TaskSyncInfo(TaskIndex).Status = TaskStatus_Doing
 
             ' 开始数据同步
-            If SyncStyle = 1 Then
+            If SyncStyle = SyncStyle_CopyAndInsert Then
                 '全量同步
                 While SourceReader.Read() AndAlso TaskSyncInfo(TaskIndex).UserStop = 0
 
@@ -581,10 +580,10 @@ Public Class clsTask
             If TaskSyncInfo(TaskIndex).UserStop Then
 
                 '用户要求停止了
-                LogOperation(TaskID, 5, "扫描" & (TaskSyncInfo(TaskIndex).SourcePassedCount + TaskSyncInfo(TaskIndex).TargetPassedCount) & "/" & (TaskSyncInfo(TaskIndex).SourceRowCount + TaskSyncInfo(TaskIndex).TargetRowCount) & ",增" & TaskSyncInfo(TaskIndex).InsertCount & ",删" & TaskSyncInfo(TaskIndex).DeleteCount & ",改" & TaskSyncInfo(TaskIndex).UpdateCount)
+                LogOperation(TaskID, UserStopSync, "扫描" & (TaskSyncInfo(TaskIndex).SourcePassedCount + TaskSyncInfo(TaskIndex).TargetPassedCount) & "/" & (TaskSyncInfo(TaskIndex).SourceRowCount + TaskSyncInfo(TaskIndex).TargetRowCount) & ",增" & TaskSyncInfo(TaskIndex).InsertCount & ",删" & TaskSyncInfo(TaskIndex).DeleteCount & ",改" & TaskSyncInfo(TaskIndex).UpdateCount)
 
-                TaskSyncInfo(TaskIndex).Status = 5
-                TaskSyncInfo(TaskIndex).StatusDesc = SyncStatusDesc(5) & ",扫描" & (TaskSyncInfo(TaskIndex).SourcePassedCount + TaskSyncInfo(TaskIndex).TargetPassedCount) & "/" & (TaskSyncInfo(TaskIndex).SourceRowCount + TaskSyncInfo(TaskIndex).TargetRowCount) & ",增" & TaskSyncInfo(TaskIndex).InsertCount & ",删" & TaskSyncInfo(TaskIndex).DeleteCount & ",改" & TaskSyncInfo(TaskIndex).UpdateCount
+                TaskSyncInfo(TaskIndex).Status = TaskStatus_UserStop
+                TaskSyncInfo(TaskIndex).StatusDesc = SyncStatusDesc(TaskStatus_UserStop) & ",扫描" & (TaskSyncInfo(TaskIndex).SourcePassedCount + TaskSyncInfo(TaskIndex).TargetPassedCount) & "/" & (TaskSyncInfo(TaskIndex).SourceRowCount + TaskSyncInfo(TaskIndex).TargetRowCount) & ",增" & TaskSyncInfo(TaskIndex).InsertCount & ",删" & TaskSyncInfo(TaskIndex).DeleteCount & ",改" & TaskSyncInfo(TaskIndex).UpdateCount
                 TaskSyncInfo(TaskIndex).StopTime = Now()
 
                 ' UserStop 1 raises TaskEndEvent. UserStop 2 raises no event and leaves the status
@@ -600,10 +599,10 @@ Public Class clsTask
             Else
 
                 '正常注销状态：同步完成
-                LogOperation(TaskID, 7, "扫描" & (TaskSyncInfo(TaskIndex).SourcePassedCount + TaskSyncInfo(TaskIndex).TargetPassedCount) & "/" & (TaskSyncInfo(TaskIndex).SourceRowCount + TaskSyncInfo(TaskIndex).TargetRowCount) & ",增" & TaskSyncInfo(TaskIndex).InsertCount & ",删" & TaskSyncInfo(TaskIndex).DeleteCount & ",改" & TaskSyncInfo(TaskIndex).UpdateCount)
+                LogOperation(TaskID, FinishSync, "扫描" & (TaskSyncInfo(TaskIndex).SourcePassedCount + TaskSyncInfo(TaskIndex).TargetPassedCount) & "/" & (TaskSyncInfo(TaskIndex).SourceRowCount + TaskSyncInfo(TaskIndex).TargetRowCount) & ",增" & TaskSyncInfo(TaskIndex).InsertCount & ",删" & TaskSyncInfo(TaskIndex).DeleteCount & ",改" & TaskSyncInfo(TaskIndex).UpdateCount)
 
-                TaskSyncInfo(TaskIndex).Status = 4
-                TaskSyncInfo(TaskIndex).StatusDesc = SyncStatusDesc(4) & ",扫描" & (TaskSyncInfo(TaskIndex).SourcePassedCount + TaskSyncInfo(TaskIndex).TargetPassedCount) & "/" & (TaskSyncInfo(TaskIndex).SourceRowCount + TaskSyncInfo(TaskIndex).TargetRowCount) & ",增" & TaskSyncInfo(TaskIndex).InsertCount & ",删" & TaskSyncInfo(TaskIndex).DeleteCount & ",改" & TaskSyncInfo(TaskIndex).UpdateCount
+                TaskSyncInfo(TaskIndex).Status = TaskStatus_Done
+                TaskSyncInfo(TaskIndex).StatusDesc = SyncStatusDesc(TaskStatus_Done) & ",扫描" & (TaskSyncInfo(TaskIndex).SourcePassedCount + TaskSyncInfo(TaskIndex).TargetPassedCount) & "/" & (TaskSyncInfo(TaskIndex).SourceRowCount + TaskSyncInfo(TaskIndex).TargetRowCount) & ",增" & TaskSyncInfo(TaskIndex).InsertCount & ",删" & TaskSyncInfo(TaskIndex).DeleteCount & ",改" & TaskSyncInfo(TaskIndex).UpdateCount
                 TaskSyncInfo(TaskIndex).StopTime = Now()
                 ' With SyncRegulation 2 the next start is StopTime plus SyncInterval, in the unit
                 ' IntervalUnit_CalChar returns for IntervalUnit. Once RepeatCount reaches 10, the
@@ -626,14 +625,14 @@ Public Class clsTask
 
                 '如果有同步后执行批处理，则执行
                 If UpdateSourceSQL <> "" Then
-                    UpdateConnObj.Connection = SourceConnObj
-                    UpdateConnObj.CommandText = UpdateSourceSQL
-                    UpdateConnObj.ExecuteNonQuery()
+                    UpdateSQLCommand.Connection = SourceConnObj
+                    UpdateSQLCommand.CommandText = UpdateSourceSQL
+                    UpdateSQLCommand.ExecuteNonQuery()
                 End If
                 If UpdateTargetSQL <> "" Then
-                    UpdateConnObj.Connection = TargetConnObj
-                    UpdateConnObj.CommandText = UpdateTargetSQL
-                    UpdateConnObj.ExecuteNonQuery()
+                    UpdateSQLCommand.Connection = TargetConnObj
+                    UpdateSQLCommand.CommandText = UpdateTargetSQL
+                    UpdateSQLCommand.ExecuteNonQuery()
                 End If
             End If
 
@@ -643,9 +642,9 @@ Public Class clsTask
         Catch ex As Exception
             LogToFile("clsTask", "Sync", Err.Description & " 源出错模块：" & Err.Source & " 任务号：" & TaskID, Err.Number)
 
-            LogOperation(TaskID, 6, "扫描" & (TaskSyncInfo(TaskIndex).SourcePassedCount + TaskSyncInfo(TaskIndex).TargetPassedCount) & "/" & (TaskSyncInfo(TaskIndex).SourceRowCount + TaskSyncInfo(TaskIndex).TargetRowCount) & ",增" & TaskSyncInfo(TaskIndex).InsertCount & ",删" & TaskSyncInfo(TaskIndex).DeleteCount & ",改" & TaskSyncInfo(TaskIndex).UpdateCount)
+            LogOperation(TaskID, ErrorStopSync, "扫描" & (TaskSyncInfo(TaskIndex).SourcePassedCount + TaskSyncInfo(TaskIndex).TargetPassedCount) & "/" & (TaskSyncInfo(TaskIndex).SourceRowCount + TaskSyncInfo(TaskIndex).TargetRowCount) & ",增" & TaskSyncInfo(TaskIndex).InsertCount & ",删" & TaskSyncInfo(TaskIndex).DeleteCount & ",改" & TaskSyncInfo(TaskIndex).UpdateCount)
 
-            TaskSyncInfo(TaskIndex).Status = 6
+            TaskSyncInfo(TaskIndex).Status = TaskStatus_ErrorStop
             ' The named log file is the current date formatted yyyy-MM-dd with .log added.
             TaskSyncInfo(TaskIndex).StatusDesc = "出错,请查看错误日志" & Format(Now(), "yyyy-MM-dd") & ".log"
             TaskSyncInfo(TaskIndex).StopTime = Now()
@@ -754,7 +753,7 @@ Public Class clsTask
                 isSame = True
 
                 '循环检查非主健字段的值是否相同
-                If SyncUpdate = 1 Then
+                If SyncUpdate = Logic_Yes Then
                     For i = 0 To OtherFieldMapRows.Length - 1
                         ' Non-key columns follow the key columns in each reader, because FieldMap
                         ' is read ordered by PrimaryKey desc and every select list is built in
@@ -812,7 +811,7 @@ Public Class clsTask
                 '目标中的主健值 < 源中的主健值，
                 '1、执行一次目标的delete操作，
                 '2、执行目标下一步操作
-                If SyncDelete = 1 Then
+                If SyncDelete = Logic_Yes Then
                     '执行目标删除操作，在目标缓冲中添加一条删除数据
                     CopyTargetRowToTarget(TargetReader, DeletedData, PrimaryFieldMapRows)
                 End If
@@ -826,7 +825,7 @@ Public Class clsTask
                 '目标中的主键值 > 源中的主键值
                 '1、在目标数据源中添加一条添加数据
                 '2、得到源下一条记录的主键值
-                If SyncInsert = 1 Then
+                If SyncInsert = Logic_Yes Then
                     '执行目标添加数据操作
                     CopySourceRowToTarget(SourceReader, AddedData, FieldMap)
                 End If
@@ -841,7 +840,7 @@ Public Class clsTask
             '如果源还有数据
             If TargetHasData = False Then
                 '增加目标一个插入缓冲
-                If SyncInsert = 1 Then
+                If SyncInsert = Logic_Yes Then
                     ' The target is exhausted, so every remaining source row is an insert
                     ' candidate. When neither reader has data, neither branch runs, and the caller
                     ' ends its loop.
@@ -851,7 +850,7 @@ Public Class clsTask
                 NextSourcePrimary(PrimaryFieldMapRows, SourceReader, TaskSyncInfo(TaskIndex))
             ElseIf SourceHasData = False Then
                 '增加目标一个删除缓冲
-                If SyncDelete = 1 Then
+                If SyncDelete = Logic_Yes Then
                     ' The source is exhausted, so every remaining target row is a delete
                     ' candidate.
                     CopyTargetRowToTarget(TargetReader, DeletedData, PrimaryFieldMapRows)
@@ -1175,7 +1174,6 @@ ErrHandler:
     Public Sub Compare()
 
         Dim i As Long
-        Dim sSQL As String
         Dim ConnObj As New OleDbConnection
         Dim DataObj As New DataTable
         Dim SqlStr As String
@@ -1187,13 +1185,10 @@ ErrHandler:
         Dim UpdateTargetSQL As String
         Dim SourcePrimaryKeyFields As String
         Dim TargetPrimaryKeyFields As String
-        Dim SourcePrimaryFields As String
-        Dim TargetPrimaryFields As String
-        Dim SourceOtherFields As String
-        Dim TargetOtherFields As String
+        Dim SourceFields As String
+        Dim TargetFields As String
         Dim SourceConnObj As New OleDbConnection
         Dim TargetConnObj As New OleDbConnection
-        Dim UpdateConnObj As New OleDbCommand
         Dim DataRow As DataRow
 
         Try
@@ -1206,15 +1201,13 @@ ErrHandler:
             UpdateTargetSQL = ""
             SourcePrimaryKeyFields = ""
             TargetPrimaryKeyFields = ""
-            SourcePrimaryFields = ""
-            TargetPrimaryFields = ""
-            SourceOtherFields = ""
-            TargetOtherFields = ""
+            SourceFields = ""
+            TargetFields = ""
 
-            SyncStyle = 1
-            SyncInsert = 0
-            SyncDelete = 0
-            SyncUpdate = 0
+            SyncStyle = SyncStyle_CopyAndInsert
+            SyncInsert = Logic_No
+            SyncDelete = Logic_No
+            SyncUpdate = Logic_No
 
             ' Compare keeps its counters in the single TaskCompareInfo, not in a per-task slot.
             TaskCompareInfo.SourcePassedCount = 0
@@ -1266,18 +1259,16 @@ ErrHandler:
                         '取出所有的字段名，组成源和目标的字段列表
                         For Each DataRow In FieldMap.Rows
                             '源字段列表
-                            If SourceOtherFields = "" Then
-                                ' Despite their names, SourceOtherFields and TargetOtherFields
-                                ' collect every mapped field, key fields first.
-                                SourceOtherFields = DataRow.Item("SourceFieldName")
+                            If SourceFields = "" Then
+                                SourceFields = DataRow.Item("SourceFieldName")
                             Else
-                                SourceOtherFields = SourceOtherFields & "," & DataRow.Item("SourceFieldName")
+                                SourceFields = SourceFields & "," & DataRow.Item("SourceFieldName")
                             End If
                             '目标字段列表
-                            If TargetOtherFields = "" Then
-                                TargetOtherFields = DataRow.Item("TargetFieldName")
+                            If TargetFields = "" Then
+                                TargetFields = DataRow.Item("TargetFieldName")
                             Else
-                                TargetOtherFields = TargetOtherFields & "," & DataRow.Item("TargetFieldName")
+                                TargetFields = TargetFields & "," & DataRow.Item("TargetFieldName")
                             End If
                         Next
 
@@ -1306,19 +1297,19 @@ ErrHandler:
             End If
 
             '记录同步状态为“同步中”
-            TaskCompareInfo.Status = 2
-            TaskCompareInfo.StatusDesc = SyncStatusDesc(2)
+            TaskCompareInfo.Status = TaskStatus_Reading
+            TaskCompareInfo.StatusDesc = SyncStatusDesc(TaskStatus_Reading)
             TaskCompareInfo.StartTime = Now()
             TaskCompareInfo.StopTime = Date.MinValue
             TaskCompareInfo.NextStartTime = Date.MinValue
-            LogOperation(TaskID, 9, "")
+            LogOperation(TaskID, StartCompare, "")
 
             '从源数据库获取数据，准备扫描
             SourceConnObj = OpenConn(DataObj.Rows(0).Item("SourceDBConnStr"))
             If Not (SourceSQL = "") Then
-                SqlStr = "SELECT " & SourceOtherFields & " FROM (" & SourceSQL & ") a"
+                SqlStr = "SELECT " & SourceFields & " FROM (" & SourceSQL & ") a"
             Else
-                SqlStr = "SELECT " & SourceOtherFields & " FROM [" & SourceTable & "]"
+                SqlStr = "SELECT " & SourceFields & " FROM [" & SourceTable & "]"
             End If
             '统计总笔数
             TaskCompareInfo.SourceRowCount = GetDataScalar("select count(*) from (" & SqlStr & ") b ", SourceConnObj)
@@ -1330,15 +1321,15 @@ ErrHandler:
             '创建目标连接对象，初始化目标数据集
             TargetConnObj = OpenConn(DataObj.Rows(0).Item("TargetDBConnStr"))
 
-            If SyncStyle = 1 Then
+            If SyncStyle = SyncStyle_CopyAndInsert Then
                 '全量同步
-                SqlStr = "SELECT " & TargetOtherFields & " FROM [" & TargetTable & "] where 1<0"
+                SqlStr = "SELECT " & TargetFields & " FROM [" & TargetTable & "] where 1<0"
             Else
                 '增量同步
                 If Not (TargetSQL = "") Then
-                    SqlStr = "SELECT " & TargetOtherFields & " FROM (" & TargetSQL & ") a"
+                    SqlStr = "SELECT " & TargetFields & " FROM (" & TargetSQL & ") a"
                 Else
-                    SqlStr = "SELECT " & TargetOtherFields & " FROM [" & TargetTable & "]"
+                    SqlStr = "SELECT " & TargetFields & " FROM [" & TargetTable & "]"
                 End If
             End If
             '统计总笔数
@@ -1351,17 +1342,17 @@ ErrHandler:
             ' UpdatedDataInCompare starts with three extra columns: the pointer to the original
             ' row, a 1-based sequence number, and the kind 增, 删 or 改. The target fields follow, so
             ' reader column i is written to column i + 3.
-            SqlStr = "SELECT 0 as 修改增量原数据指针,0 as 增量序号,'' as 增量类别," & TargetOtherFields & " FROM [" & TargetTable & "] where 1<0"
+            SqlStr = "SELECT 0 as 修改增量原数据指针,0 as 增量序号,'' as 增量类别," & TargetFields & " FROM [" & TargetTable & "] where 1<0"
             UpdatedDataInCompare = GetDataTable(SqlStr, TargetConnObj)
-            SqlStr = "SELECT " & TargetOtherFields & " FROM [" & TargetTable & "] where 1<0"
+            SqlStr = "SELECT " & TargetFields & " FROM [" & TargetTable & "] where 1<0"
             ' OriginalDataInCompare holds the target's values only for modified entries, in the
             ' order they were found.
             OriginalDataInCompare = GetDataTable(SqlStr, TargetConnObj)
 
-            TaskCompareInfo.Status = 3
+            TaskCompareInfo.Status = TaskStatus_Doing
 
             ' 开始对比
-            If SyncStyle = 1 Then
+            If SyncStyle = SyncStyle_CopyAndInsert Then
                 '全量同步，不判断增量
                 While SourceReader.Read() AndAlso TaskCompareInfo.UserStop = 0
 
@@ -1370,8 +1361,8 @@ ErrHandler:
                     ' to 100000.
                     TaskCompareInfo.InsertCount = TaskCompareInfo.InsertCount + 1
                     '复制源的内容到目标的 Updated 内容中
-                    If UpdatedDataInCompare.Rows.Count < 100000 Then
-                        CopyReaderToUpdatedTable(SourceReader, UpdatedDataInCompare, 1)
+                    If UpdatedDataInCompare.Rows.Count < CompareScalar_Max Then
+                        CopyReaderToUpdatedTable(SourceReader, UpdatedDataInCompare, SyncOperation_Insert)
                     End If
 
                 End While
@@ -1396,14 +1387,14 @@ ErrHandler:
             If TaskCompareInfo.UserStop Then
 
                 '用户要求停止了
-                LogOperation(TaskID, 10, "扫描" & (TaskCompareInfo.SourcePassedCount + TaskCompareInfo.TargetPassedCount) & "/" & (TaskCompareInfo.SourceRowCount + TaskCompareInfo.TargetRowCount) & ",找到增量：增" & TaskCompareInfo.InsertCount & ",删" & TaskCompareInfo.DeleteCount & ",改" & TaskCompareInfo.UpdateCount)
+                LogOperation(TaskID, UserStopCompare, "扫描" & (TaskCompareInfo.SourcePassedCount + TaskCompareInfo.TargetPassedCount) & "/" & (TaskCompareInfo.SourceRowCount + TaskCompareInfo.TargetRowCount) & ",找到增量：增" & TaskCompareInfo.InsertCount & ",删" & TaskCompareInfo.DeleteCount & ",改" & TaskCompareInfo.UpdateCount)
 
-                TaskCompareInfo.Status = 5
-                TaskCompareInfo.StatusDesc = SyncStatusDesc(5) & ",扫描" & (TaskCompareInfo.SourcePassedCount + TaskCompareInfo.TargetPassedCount) & "/" & (TaskCompareInfo.SourceRowCount + TaskCompareInfo.TargetRowCount) & ",找到增量：增" & TaskCompareInfo.InsertCount & ",删" & TaskCompareInfo.DeleteCount & ",改" & TaskCompareInfo.UpdateCount
+                TaskCompareInfo.Status = TaskStatus_UserStop
+                TaskCompareInfo.StatusDesc = SyncStatusDesc(TaskStatus_UserStop) & ",扫描" & (TaskCompareInfo.SourcePassedCount + TaskCompareInfo.TargetPassedCount) & "/" & (TaskCompareInfo.SourceRowCount + TaskCompareInfo.TargetRowCount) & ",找到增量：增" & TaskCompareInfo.InsertCount & ",删" & TaskCompareInfo.DeleteCount & ",改" & TaskCompareInfo.UpdateCount
                 ' The counts keep rising past the 100000-row cap, so the sum can exceed the stored
                 ' rows. With 120000 differences, only 100000 rows are stored and the note is
                 ' added.
-                If TaskCompareInfo.InsertCount + TaskCompareInfo.DeleteCount + TaskCompareInfo.UpdateCount > 100000 Then
+                If TaskCompareInfo.InsertCount + TaskCompareInfo.DeleteCount + TaskCompareInfo.UpdateCount > CompareScalar_Max Then
                     TaskCompareInfo.StatusDesc = TaskCompareInfo.StatusDesc & "(基于性能原因，最多显示10万条增量数据)"
                 End If
                 TaskCompareInfo.StopTime = Now()
@@ -1419,11 +1410,11 @@ ErrHandler:
             Else
 
                 '正常注销状态：对比完成
-                LogOperation(TaskID, 12, "扫描" & (TaskCompareInfo.SourcePassedCount + TaskCompareInfo.TargetPassedCount) & "/" & (TaskCompareInfo.SourceRowCount + TaskCompareInfo.TargetRowCount) & ",找到增量：增" & TaskCompareInfo.InsertCount & ",删" & TaskCompareInfo.DeleteCount & ",改" & TaskCompareInfo.UpdateCount)
+                LogOperation(TaskID, FinishCompare, "扫描" & (TaskCompareInfo.SourcePassedCount + TaskCompareInfo.TargetPassedCount) & "/" & (TaskCompareInfo.SourceRowCount + TaskCompareInfo.TargetRowCount) & ",找到增量：增" & TaskCompareInfo.InsertCount & ",删" & TaskCompareInfo.DeleteCount & ",改" & TaskCompareInfo.UpdateCount)
 
-                TaskCompareInfo.Status = 4
-                TaskCompareInfo.StatusDesc = SyncStatusDesc(4) & ",扫描" & (TaskCompareInfo.SourcePassedCount + TaskCompareInfo.TargetPassedCount) & "/" & (TaskCompareInfo.SourceRowCount + TaskCompareInfo.TargetRowCount) & ",找到增量：增" & TaskCompareInfo.InsertCount & ",删" & TaskCompareInfo.DeleteCount & ",改" & TaskCompareInfo.UpdateCount
-                If TaskCompareInfo.InsertCount + TaskCompareInfo.DeleteCount + TaskCompareInfo.UpdateCount > 100000 Then
+                TaskCompareInfo.Status = TaskStatus_Done
+                TaskCompareInfo.StatusDesc = SyncStatusDesc(TaskStatus_Done) & ",扫描" & (TaskCompareInfo.SourcePassedCount + TaskCompareInfo.TargetPassedCount) & "/" & (TaskCompareInfo.SourceRowCount + TaskCompareInfo.TargetRowCount) & ",找到增量：增" & TaskCompareInfo.InsertCount & ",删" & TaskCompareInfo.DeleteCount & ",改" & TaskCompareInfo.UpdateCount
+                If TaskCompareInfo.InsertCount + TaskCompareInfo.DeleteCount + TaskCompareInfo.UpdateCount > CompareScalar_Max Then
                     TaskCompareInfo.StatusDesc = TaskCompareInfo.StatusDesc & "(基于性能原因，最多显示10万条增量数据)"
                 End If
                 TaskCompareInfo.StopTime = Now()
@@ -1437,9 +1428,9 @@ ErrHandler:
         Catch ex As Exception
             LogToFile("clsTask", "Compare", Err.Description & " 源出错模块：" & Err.Source & " 任务号：" & TaskID, Err.Number)
 
-            LogOperation(TaskID, 11, "扫描" & (TaskCompareInfo.SourcePassedCount + TaskCompareInfo.TargetPassedCount) & "/" & (TaskCompareInfo.SourceRowCount + TaskCompareInfo.TargetRowCount) & ",找到增量：增" & TaskCompareInfo.InsertCount & ",删" & TaskCompareInfo.DeleteCount & ",改" & TaskCompareInfo.UpdateCount)
+            LogOperation(TaskID, ErrorStopCompare, "扫描" & (TaskCompareInfo.SourcePassedCount + TaskCompareInfo.TargetPassedCount) & "/" & (TaskCompareInfo.SourceRowCount + TaskCompareInfo.TargetRowCount) & ",找到增量：增" & TaskCompareInfo.InsertCount & ",删" & TaskCompareInfo.DeleteCount & ",改" & TaskCompareInfo.UpdateCount)
 
-            TaskCompareInfo.Status = 6
+            TaskCompareInfo.Status = TaskStatus_ErrorStop
             TaskCompareInfo.StatusDesc = "出错,请查看错误日志" & Format(Now(), "yyyy-MM-dd") & ".log"
             TaskCompareInfo.StopTime = Now()
             RaiseEvent TaskEndEvent(TaskID)
@@ -1517,7 +1508,7 @@ ErrHandler:
                 isSame = True
 
                 '循环检查非主健字段的值是否相同
-                If SyncUpdate = 1 Then
+                If SyncUpdate = Logic_Yes Then
                     For i = 0 To OtherFieldMapRows.Length - 1
                         Col = PrimaryFieldMapRows.Length + i
                         '某个非主健字段的值相同（早就已经不判断是数值/文本/日期了，因为 reader(i) 不管什么类型都是 Object 的）
@@ -1554,14 +1545,14 @@ ErrHandler:
                     TaskCompareInfo.UpdateCount = TaskCompareInfo.UpdateCount + 1
                     ' The original and the updated row are stored under the same cap check, so
                     ' every stored 改 entry has its original.
-                    If UpdatedDataInCompare.Rows.Count < 100000 Then
+                    If UpdatedDataInCompare.Rows.Count < CompareScalar_Max Then
                         ' The original row has to be added before the updated row.
                         ' CopyReaderToUpdatedTable stores OriginalDataInCompare.Rows.Count, taken
                         ' after this add, as the 1-based position of the matching original. The
                         ' third modified entry gets pointer 3, and its original is at index 2.
                         CopyReaderToDataTable(TargetReader, OriginalDataInCompare)
                         '复制不相同的源数据行到 UpdatedDataInCompare
-                        CopyReaderToUpdatedTable(SourceReader, UpdatedDataInCompare, 3)
+                        CopyReaderToUpdatedTable(SourceReader, UpdatedDataInCompare, SyncOperation_Update)
                     End If
 
                 End If
@@ -1575,13 +1566,13 @@ ErrHandler:
                 '目标中的主健值 < 源中的主健值，
                 '1、执行一次目标的delete操作，
                 '2、执行目标下一步操作
-                If SyncDelete = 1 Then
+                If SyncDelete = Logic_Yes Then
                     '执行目标删除操作，在目标缓冲中添加一条删除数据
                     TaskCompareInfo.DeleteCount = TaskCompareInfo.DeleteCount + 1
-                    If UpdatedDataInCompare.Rows.Count < 100000 Then
+                    If UpdatedDataInCompare.Rows.Count < CompareScalar_Max Then
                         ' A delete entry stores the target row, and an insert entry stores the
                         ' source row.
-                        CopyReaderToUpdatedTable(TargetReader, UpdatedDataInCompare, 2)
+                        CopyReaderToUpdatedTable(TargetReader, UpdatedDataInCompare, SyncOperation_Delete)
                     End If
                 End If
                 NextTargetPrimary(PrimaryFieldMapRows, TargetReader, TaskCompareInfo)
@@ -1591,11 +1582,11 @@ ErrHandler:
                 '目标中的主键值 > 源中的主键值
                 '1、在目标数据源中添加一条添加数据
                 '2、得到源下一条记录的主键值
-                If SyncInsert = 1 Then
+                If SyncInsert = Logic_Yes Then
                     '执行目标添加数据操作
                     TaskCompareInfo.InsertCount = TaskCompareInfo.InsertCount + 1
-                    If UpdatedDataInCompare.Rows.Count < 100000 Then
-                        CopyReaderToUpdatedTable(SourceReader, UpdatedDataInCompare, 1)
+                    If UpdatedDataInCompare.Rows.Count < CompareScalar_Max Then
+                        CopyReaderToUpdatedTable(SourceReader, UpdatedDataInCompare, SyncOperation_Insert)
                     End If
                 End If
                 NextSourcePrimary(PrimaryFieldMapRows, SourceReader, TaskCompareInfo)
@@ -1606,20 +1597,20 @@ ErrHandler:
             '如果源还有数据
             If TargetHasData = False Then
                 '增加目标一个插入缓冲
-                If SyncInsert = 1 Then
+                If SyncInsert = Logic_Yes Then
                     TaskCompareInfo.InsertCount = TaskCompareInfo.InsertCount + 1
-                    If UpdatedDataInCompare.Rows.Count < 100000 Then
-                        CopyReaderToUpdatedTable(SourceReader, UpdatedDataInCompare, 1)
+                    If UpdatedDataInCompare.Rows.Count < CompareScalar_Max Then
+                        CopyReaderToUpdatedTable(SourceReader, UpdatedDataInCompare, SyncOperation_Insert)
                     End If
                 End If
                 '得到SourceReader,TargetReader,下一个源主键值
                 NextSourcePrimary(PrimaryFieldMapRows, SourceReader, TaskCompareInfo)
             ElseIf SourceHasData = False Then
                 '增加目标一个删除缓冲
-                If SyncDelete = 1 Then
+                If SyncDelete = Logic_Yes Then
                     TaskCompareInfo.DeleteCount = TaskCompareInfo.DeleteCount + 1
-                    If UpdatedDataInCompare.Rows.Count < 100000 Then
-                        CopyReaderToUpdatedTable(TargetReader, UpdatedDataInCompare, 2)
+                    If UpdatedDataInCompare.Rows.Count < CompareScalar_Max Then
+                        CopyReaderToUpdatedTable(TargetReader, UpdatedDataInCompare, SyncOperation_Delete)
                     End If
                 End If
                 '得到TargetReader,下一个目标主键值
@@ -1650,7 +1641,7 @@ ErrHandler:
         For ifield = 0 To DataReader.FieldCount - 1
             newRow(ifield + 3) = DataReader(ifield)
         Next
-        If SyncOperation = 3 Then
+        If SyncOperation = SyncOperation_Update Then
             ' Only 改 rows point into OriginalDataInCompare. Other kinds store 0.
             newRow(0) = OriginalDataInCompare.Rows.Count                       '修改增量表单独有的列-原数据指针
         Else
@@ -1658,11 +1649,11 @@ ErrHandler:
         End If
         ' The sequence is the 1-based position in UpdatedTable, so the first stored entry gets 1.
         newRow(1) = UpdatedTable.Rows.Count + 1
-        If SyncOperation = 1 Then
+        If SyncOperation = SyncOperation_Insert Then
             newRow(2) = "增"
-        ElseIf SyncOperation = 2 Then
+        ElseIf SyncOperation = SyncOperation_Delete Then
             newRow(2) = "删"
-        ElseIf SyncOperation = 3 Then
+        ElseIf SyncOperation = SyncOperation_Update Then
             newRow(2) = "改"
         End If
 
@@ -1703,10 +1694,10 @@ ErrHandler:
     '***********************************************************************************
 
 
-    Public Delegate Sub TaskEndEventEventHandler(ByVal TaskID As Long)
+    Public Delegate Sub TaskEndEventHandler(ByVal TaskID As Long)
     ''' <summary>
     ''' The event is raised on a stop with UserStop 1, on a normal finish and on an error, but not
     ''' on a pause.
     ''' </summary>
-    Public Event TaskEndEvent As TaskEndEventEventHandler
+    Public Event TaskEndEvent As TaskEndEventHandler
 End Class
