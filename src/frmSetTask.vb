@@ -774,51 +774,51 @@ L0:
         ' Captions use indexes 1 to 8 and are added to both combos in that order, so a combo index
         ' is always the caption index minus 1. For example, "Oracle" is caption 3 and combo item
         ' 2. Index 0 is never filled.
-        DBTypeCaption(1) = "Access"
-        DBTypeCaption(2) = "SQL Server"
-        DBTypeCaption(3) = "Oracle"
-        DBTypeCaption(4) = "MySQL"
-        DBTypeCaption(5) = "DB2"
-        DBTypeCaption(6) = "Excel文件（.xls .xlsx）"
-        DBTypeCaption(7) = "文本文件（.txt .csv等）"
-        DBTypeCaption(8) = "其它数据库"
+        DBTypeCaption(DBType_Access) = "Access"
+        DBTypeCaption(DBType_SQLServer) = "SQL Server"
+        DBTypeCaption(DBType_Oracle) = "Oracle"
+        DBTypeCaption(DBType_MySQL) = "MySQL"
+        DBTypeCaption(DBType_DB2) = "DB2"
+        DBTypeCaption(DBType_ExcelFile) = "Excel文件（.xls .xlsx）"
+        DBTypeCaption(DBType_TextFile) = "文本文件（.txt .csv等）"
+        DBTypeCaption(DBType_Others) = "其它数据库"
         ' 以下数组用于提示连接字符串范例
-        DBConnStrSourceSample(1) = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=.\SampleData\source.mdb;Persist Security Info=False;"
-        DBConnStrSourceSample(2) = "Provider=SQLNCLI10;Server=127.0.0.1;Database=Northwind;Uid=sa;Pwd=123456;"
-        DBConnStrSourceSample(3) = "Provider=msdaora;Data Source=127.0.0.1;User Id=sa;Password=123456;"
-        DBConnStrSourceSample(4) = "Provider=MySQLProv;Data Source=127.0.0.1;User Id=sa;Password=123456;"
-        DBConnStrSourceSample(5) = "Provider=DB2OLEDB;Network Transport Library=TCPIP;Network Address=127.0.0.1;Initial Catalog=MyCtlg;Package Collection=MyPkgCol;Default Schema=Schema;User ID=sa;Password=123456;"
-        DBConnStrSourceSample(6) = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=.\SampleData\source.xls;Extended Properties=""Excel 8.0;HDR=YES"";"
-        DBConnStrSourceSample(7) = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=.\SampleData\;Extended Properties=""text;HDR=Yes;FMT=Delimited"";"
-        DBConnStrSourceSample(8) = "Provider="
-        DBConnStrTargetSample(1) = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=.\SampleData\target.mdb;Persist Security Info=False;"
-        DBConnStrTargetSample(2) = "Provider=SQLNCLI10;Server=127.0.0.1;Database=Northwind;Uid=sa;Pwd=123456;"
-        DBConnStrTargetSample(3) = "Provider=msdaora;Data Source=127.0.0.1;User Id=sa;Password=123456;"
-        DBConnStrTargetSample(4) = "Provider=MySQLProv;Data Source=127.0.0.1;User Id=sa;Password=123456;"
-        DBConnStrTargetSample(5) = "Provider=DB2OLEDB;Network Transport Library=TCPIP;Network Address=127.0.0.1;Initial Catalog=MyCtlg;Package Collection=MyPkgCol;Default Schema=Schema;User ID=sa;Password=123456;"
-        DBConnStrTargetSample(6) = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=.\SampleData\target.xls;Extended Properties=""Excel 8.0;HDR=YES"";"
-        DBConnStrTargetSample(7) = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=.\SampleData\;Extended Properties=""text;HDR=Yes;FMT=Delimited"";"
-        DBConnStrTargetSample(8) = "Provider="
+        DBConnStrSourceSample(DBType_Access) = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=.\SampleData\source.mdb;Persist Security Info=False;"
+        DBConnStrSourceSample(DBType_SQLServer) = "Provider=SQLNCLI10;Server=127.0.0.1;Database=Northwind;Uid=sa;Pwd=123456;"
+        DBConnStrSourceSample(DBType_Oracle) = "Provider=msdaora;Data Source=127.0.0.1;User Id=sa;Password=123456;"
+        DBConnStrSourceSample(DBType_MySQL) = "Provider=MySQLProv;Data Source=127.0.0.1;User Id=sa;Password=123456;"
+        DBConnStrSourceSample(DBType_DB2) = "Provider=DB2OLEDB;Network Transport Library=TCPIP;Network Address=127.0.0.1;Initial Catalog=MyCtlg;Package Collection=MyPkgCol;Default Schema=Schema;User ID=sa;Password=123456;"
+        DBConnStrSourceSample(DBType_ExcelFile) = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=.\SampleData\source.xls;Extended Properties=""Excel 8.0;HDR=YES"";"
+        DBConnStrSourceSample(DBType_TextFile) = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=.\SampleData\;Extended Properties=""text;HDR=Yes;FMT=Delimited"";"
+        DBConnStrSourceSample(DBType_Others) = "Provider="
+        DBConnStrTargetSample(DBType_Access) = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=.\SampleData\target.mdb;Persist Security Info=False;"
+        DBConnStrTargetSample(DBType_SQLServer) = "Provider=SQLNCLI10;Server=127.0.0.1;Database=Northwind;Uid=sa;Pwd=123456;"
+        DBConnStrTargetSample(DBType_Oracle) = "Provider=msdaora;Data Source=127.0.0.1;User Id=sa;Password=123456;"
+        DBConnStrTargetSample(DBType_MySQL) = "Provider=MySQLProv;Data Source=127.0.0.1;User Id=sa;Password=123456;"
+        DBConnStrTargetSample(DBType_DB2) = "Provider=DB2OLEDB;Network Transport Library=TCPIP;Network Address=127.0.0.1;Initial Catalog=MyCtlg;Package Collection=MyPkgCol;Default Schema=Schema;User ID=sa;Password=123456;"
+        DBConnStrTargetSample(DBType_ExcelFile) = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=.\SampleData\target.xls;Extended Properties=""Excel 8.0;HDR=YES"";"
+        DBConnStrTargetSample(DBType_TextFile) = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=.\SampleData\;Extended Properties=""text;HDR=Yes;FMT=Delimited"";"
+        DBConnStrTargetSample(DBType_Others) = "Provider="
 
         ComboSourceDBType.Items.Clear()
-        ComboSourceDBType.Items.Add(DBTypeCaption(1))
-        ComboSourceDBType.Items.Add(DBTypeCaption(2))
-        ComboSourceDBType.Items.Add(DBTypeCaption(3))
-        ComboSourceDBType.Items.Add(DBTypeCaption(4))
-        ComboSourceDBType.Items.Add(DBTypeCaption(5))
-        ComboSourceDBType.Items.Add(DBTypeCaption(6))
-        ComboSourceDBType.Items.Add(DBTypeCaption(7))
-        ComboSourceDBType.Items.Add(DBTypeCaption(8))
+        ComboSourceDBType.Items.Add(DBTypeCaption(DBType_Access))
+        ComboSourceDBType.Items.Add(DBTypeCaption(DBType_SQLServer))
+        ComboSourceDBType.Items.Add(DBTypeCaption(DBType_Oracle))
+        ComboSourceDBType.Items.Add(DBTypeCaption(DBType_MySQL))
+        ComboSourceDBType.Items.Add(DBTypeCaption(DBType_DB2))
+        ComboSourceDBType.Items.Add(DBTypeCaption(DBType_ExcelFile))
+        ComboSourceDBType.Items.Add(DBTypeCaption(DBType_TextFile))
+        ComboSourceDBType.Items.Add(DBTypeCaption(DBType_Others))
 
         ComboTargetDBType.Items.Clear()
-        ComboTargetDBType.Items.Add(DBTypeCaption(1))
-        ComboTargetDBType.Items.Add(DBTypeCaption(2))
-        ComboTargetDBType.Items.Add(DBTypeCaption(3))
-        ComboTargetDBType.Items.Add(DBTypeCaption(4))
-        ComboTargetDBType.Items.Add(DBTypeCaption(5))
-        ComboTargetDBType.Items.Add(DBTypeCaption(6))
-        ComboTargetDBType.Items.Add(DBTypeCaption(7))
-        ComboTargetDBType.Items.Add(DBTypeCaption(8))
+        ComboTargetDBType.Items.Add(DBTypeCaption(DBType_Access))
+        ComboTargetDBType.Items.Add(DBTypeCaption(DBType_SQLServer))
+        ComboTargetDBType.Items.Add(DBTypeCaption(DBType_Oracle))
+        ComboTargetDBType.Items.Add(DBTypeCaption(DBType_MySQL))
+        ComboTargetDBType.Items.Add(DBTypeCaption(DBType_DB2))
+        ComboTargetDBType.Items.Add(DBTypeCaption(DBType_ExcelFile))
+        ComboTargetDBType.Items.Add(DBTypeCaption(DBType_TextFile))
+        ComboTargetDBType.Items.Add(DBTypeCaption(DBType_Others))
 
         ' Setting SelectedIndex raises the type handlers, which read DBConnStrSourceSample and
         ' DBConnStrTargetSample, so both arrays must already be filled at this point. Only TaskID
